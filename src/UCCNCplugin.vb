@@ -114,13 +114,13 @@ Partial Public Class UCCNCplugin
     End Sub
 
     ''' <summary>
-    ''' Starts InvokeProcThread when no thread reference is held. Otherwise the call counts as a
+    ''' Starts MyProcThread when no thread reference is held. Otherwise the call counts as a
     ''' stop request: decelerate, drop the reference and set Stopflag.
     ''' </summary>
     Public Sub MyProc()
 
         If thrMyProc Is Nothing Then
-            thrMyProc = New System.Threading.Thread(AddressOf InvokeProcThread)
+            thrMyProc = New System.Threading.Thread(AddressOf MyProcThread)
             ' The worker copies the caller's culture so it formats and parses numbers the same way
             ' as the calling thread.
             thrMyProc.CurrentCulture = System.Threading.Thread.CurrentThread.CurrentCulture
@@ -152,7 +152,7 @@ Partial Public Class UCCNCplugin
     ''' </summary>
     Private Sub MyListProc()
 
-        Dim thr1 As New System.Threading.Thread(AddressOf InvokeListProcThread)
+        Dim thr1 As New System.Threading.Thread(AddressOf MyListProcThread)
         thr1.CurrentCulture = System.Threading.Thread.CurrentThread.CurrentCulture
         thr1.Start()
     End Sub
@@ -178,7 +178,7 @@ Partial Public Class UCCNCplugin
     ''' </summary>
     Private Function IsMoving() As Boolean
 
-        Dim thrIsMoving As New System.Threading.Thread(AddressOf InvokeCheckIsMoving)
+        Dim thrIsMoving As New System.Threading.Thread(AddressOf CheckIsMoving)
         thrIsMoving.CurrentCulture = System.Threading.Thread.CurrentThread.CurrentCulture
         thrIsMoving.Start()
         Do While thrIsMoving.IsAlive
