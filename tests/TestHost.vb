@@ -11,6 +11,8 @@ Public Class TestHost
     Public ReadOnly Plugin As New ClassLibrary1.UCCNCplugin()
     ' Runs when a dialog is open, before it is answered.
     Public OnDialog As Action
+    ' The titles of all the dialogs answered so far.
+    Public ReadOnly Dialogs As New List(Of String)
 
     Public Sub New(Optional ByVal profile As String = Nothing)
         Dim file As String = Nothing
@@ -39,32 +41,50 @@ Public Class TestHost
         Dim finished As Boolean
         Dim answerer As New Thread(
             Sub()
-                Dim answered As New HashSet(Of Form)
+                Dim answerof As New Dictionary(Of Form, String)
                 Do Until finished
-                    For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                        If answered.Add(dialog) Then
+                    For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToList()
+                        If Not answerof.ContainsKey(dialog) Then
                             titles.Add(dialog.Text)
                             If OnDialog IsNot Nothing Then OnDialog()
-                            Dim answer As String = If(titles.Count <= answers.Length, answers(titles.Count - 1), "OK")
-                            dialog.Invoke(Sub() Click(dialog, answer))
+                            answerof(dialog) = If(titles.Count <= answers.Length, answers(titles.Count - 1), "OK")
                         End If
+                        ' Clicked again while it stays open: a click before it is ready is lost.
+                        Try
+                            ' A dialog without the answer's button gets OK: the test fails on what follows.
+                            dialog.Invoke(Sub() If Not Click(dialog, answerof(dialog)) Then Click(dialog, "OK"))
+                        Catch ex As Exception When TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is InvalidOperationException
+                        End Try
                     Next
-                    Thread.Sleep(20)
+                    Thread.Sleep(100)
                 Loop
             End Sub)
         answerer.Start()
         Plugin.Buttonpress_event_thread(button, True)
         finished = True
         answerer.Join()
+        Dialogs.AddRange(titles)
         Return titles
     End Function
 
-    Private Shared Sub Click(ByVal parent As Control, ByVal text As String)
+    Private Shared Function Click(ByVal parent As Control, ByVal text As String) As Boolean
         For Each child As Control In parent.Controls
-            If TypeOf child Is Button AndAlso child.Text = text Then DirectCast(child, Button).PerformClick() : Return
-            Click(child, text)
+            If TypeOf child Is Button AndAlso child.Text = text Then DirectCast(child, Button).PerformClick() : Return True
+            If Click(child, text) Then Return True
         Next
-    End Sub
+        Return False
+    End Function
+
+    ' Waits up to five seconds for a condition the plugin's own thread brings about.
+    Public Shared Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
+        Dim limit As Date = Date.Now.AddSeconds(5)
+        Do Until condition()
+            If Date.Now > limit Then Return False
+            Thread.Sleep(20)
+        Loop
+        Thread.Sleep(200)
+        Return True
+    End Function
 
     ' What the host printed: G-code lines, status messages, host button presses, pin changes.
     Public Function Log() As List(Of String)
@@ -89,6 +109,25 @@ Public Class TestHost
             Host.Setcheckboxstate(True, True, n)
         Next
     End Sub
+
+    Public Function Field(ByVal number As Integer) As String
+        Return Host.Getfield(True, number)
+    End Function
+
+    ' Where the zero of an axis (0 = X, 1 = Y, 2 = Z) sits in machine coordinates.
+    Public Function Zero(ByVal axis As Integer) As Double
+        Dim work As Double() = {Host.GetXpos(), Host.GetYpos(), Host.GetZpos()}
+        Return Host.Machineposition(axis) - work(axis)
+    End Function
+
+    ' Selects a probing mode, places the surfaces (axis, machine coordinate, ...) and runs it.
+    Public Function Probe(ByVal mode As Integer, ByVal ParamArray surfaces As Double()) As List(Of String)
+        For i As Integer = 0 To surfaces.Length - 1 Step 2
+            Host.AddSurface(CInt(surfaces(i)), surfaces(i + 1))
+        Next
+        Press(mode)
+        Return Press(10719)
+    End Function
 
     ' Probe data most probing tests share: feed 100, no slow touch, distance 20, XY clearance 30,
     ' Z lift 10, corner distance 15, diameter 2, retract 1, air port 1 pin 5.
