@@ -259,6 +259,8 @@ Namespace Plugininterface
             End If
             Report("gcode: " & line)
             Dim words As String() = line.ToUpperInvariant().Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+            ' G68's A and B words are the centre of rotation, not a move; rotation is only recorded.
+            If words.Contains("G68") Then Return
             Dim target(3) As Double
             Dim hasaxis, machinecoords, probe As Boolean
             Dim incremental As Boolean = (distancemode = 91)
