@@ -1,6 +1,8 @@
 ' Stand-in for the CNC control host program that loads the plugin: its screen (fields, checkboxes,
 ' buttons, LEDs), its profile, and a plain machine (instant moves, probe contact surfaces, Stop).
-' Only the members the plugin calls are here. It prints what it does, one line each.
+' Only the members the plugin calls are here, beside its user's controls (AddSurface, PressStop)
+' and what the example host and the tests read (Log, IdleFor, Machineposition). It prints what it
+' does, one line each.
 Imports System.Threading
 
 Namespace Plugininterface
