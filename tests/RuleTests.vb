@@ -2,17 +2,15 @@ Imports Xunit
 
 ' The rules and error paths the jobs rest on.
 Public Class RuleTests
-    Private Const X As Double = 0
-
     ' An X+ edge probe at a surface at machine X10, set up by the given step.
-    Private Shared Function EdgeProbe(ByVal setup As Action(Of TestHost), ParamArray answers As String()) As TestHost
+    Private Shared Function EdgeProbe(ByVal setup As Action(Of TestHost)) As TestHost
         Dim rig = TestHost.Started()
         rig.ProbeData()
         setup(rig)
         rig.Host.AddSurface(0, 10)
         rig.Press(10704)
         rig.Host.Log.Clear()
-        rig.Press(10719, answers)
+        rig.Press(10719)
         Return rig
     End Function
 
