@@ -9,6 +9,7 @@ Partial Public Class UCCNCplugin
     ''' </summary>
     Public Sub Probe_Lower_Left()
 
+        Probe_Data()
         If TripleEdge Then
             'Check for current Z zero on plate at LED #700
             If Controller.GetLED(700) Then
@@ -26,8 +27,6 @@ Partial Public Class UCCNCplugin
 
             End If
         End If
-        Probe_Data()
-
         ClearProbeData()
         ' Cleared before the check so a result from an earlier run cannot stop this one. True
         ' afterwards aborts before any motion.
@@ -378,7 +377,7 @@ Partial Public Class UCCNCplugin
 
         If TripleEdge Then
 
-            ZNew = ZNew + ZLift
+            ZNew = Controller.Getfielddouble(True, 228) + ZLift
 
             If Controller.Getcheckboxstate(True, 20735) Then
                 gcodestr = "G1 Z" & ZNew & " F" & ProbeZFeed

@@ -9,6 +9,7 @@ Partial Public Class UCCNCplugin
     Sub Probe_Upper_Right()
         ' The confirmation comes before any motion; Cancel leaves everything untouched. OK clears
         ' LED 700, checkbox 20700 and field 20327.
+        Probe_Data()
         If TripleEdge Then
             If Controller.GetLED(700) Then
                 Dim D As DialogResult = MessageBox.Show("Tool Setter is currently calibrated to Z zero." + Environment.NewLine + "Running Auto Zero routine will require re-calibration. " + Environment.newline +"Press OK to continue, or Cancel to abort Auto Zero.", "Material Offset < 0", MessageBoxButtons.OKCancel, MessageBoxIcon.Error)
@@ -23,7 +24,6 @@ Partial Public Class UCCNCplugin
                 End If
             End If 
         End If
-        Probe_Data()
         ClearProbeData()
         ' Cleared before the check so a failure from an earlier run cannot block this one.
         ' Probe_Data_Check sets it to abort.
@@ -310,7 +310,7 @@ SkipSetG90:
             Controller.Validatefield(true, 226)
         End If
         If TripleEdge Then
-            ZNew = ZNew + ZLift
+            ZNew = Controller.Getfielddouble(True, 228) + ZLift
             If Controller.Getcheckboxstate(true,20735) Then
                 gcodestr = "G1 Z" & ZNew & " F" & ProbeZFeed
             Else

@@ -4,6 +4,7 @@ Imports System.Timers
 Partial Public Class UCCNCplugin
 
     Public Sub Probe_Lower_Right()
+        Probe_Data() 'Read data fields into variables
         ' Only the Triple Edge path probes Z and rewrites the Z position, so the tool-setter
         ' warning is shown only when it is selected.
         If TripleEdge = True Then
@@ -26,8 +27,6 @@ Partial Public Class UCCNCplugin
                 End If
             End If
         End If
-
-        Probe_Data() 'Read data fields into variables
 
         ClearProbeData() 'Clears out any previous G31 probing data
         ProbeDataFlag = False 'Set data flag to false until all needed data is present
@@ -246,7 +245,7 @@ Partial Public Class UCCNCplugin
         End If
 
         If TripleEdge = True Then   'If Triple edge find is selected, find Z, move to corner of part, find Y, then find X
-            ZNew = ZNew + ZLift     'Lift Z before moving to next probing point
+            ZNew = Controller.Getfielddouble(True, 228) + ZLift     'Lift Z before moving to next probing point
             If Controller.Getcheckboxstate(True, 20735) = True Then
                 gcodestr = "G1 Z" & ZNew & " F" & ProbeZFeed
             Else

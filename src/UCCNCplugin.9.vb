@@ -10,6 +10,8 @@ Partial Public Class UCCNCplugin
         'If the Tool Setter is calibrated to Z zero, running the triple edge probe
         'resets that calibration, so give the user a chance to abort.
 
+        'Get probing data from the display screen and validate.
+        Probe_Data()
         If TripleEdge Then
             If Controller.GetLED(700) Then
                 Dim ZeroResult As System.Windows.Forms.DialogResult = MessageBox.Show("Tool Setter is currently calibrated to Z zero." _
@@ -20,7 +22,7 @@ Partial Public Class UCCNCplugin
                     "Material Offset < 0", MessageBoxButtons.OKCancel, MessageBoxIcon.Error)
 
                 ' OK clears LED 700, unchecks checkbox 20700 and sets field 20327 to 0 before
-                ' probing starts. Cancel returns before any data is read or any motion is made.
+                ' probing starts. Cancel returns before any motion is made.
                 If ZeroResult = DialogResult.OK Then
                     'Reset Tool Setter Calibration LED and uncheck Tool Setter checkbox.
                     Controller.SetLED(False, 700)
@@ -35,8 +37,6 @@ Partial Public Class UCCNCplugin
             End If
         End If
 
-        'Get probing data from the display screen and validate.
-        Probe_Data()
         ClearProbeData()
 
         ' The flag is cleared first because Probe_Data_Check only sets it on error, so a result
@@ -450,7 +450,7 @@ Partial Public Class UCCNCplugin
 
         'Optional triple edge probe to determine the material top.
         If TripleEdge Then
-            ZNew = ZNew + ZLift
+            ZNew = Controller.Getfielddouble(True, 228) + ZLift
             'Lift the probe tool.
             If Controller.Getcheckboxstate(True, 20735) = True Then
                 gcodestr = "G1 Z" + ZNew.ToString + " F" + ProbeZFeed.ToString

@@ -265,11 +265,25 @@ Public Class JobTests
             Assert.Equal({corner(3), corner(4)}, {rig.Zero(X), rig.Zero(Y)})
         Next
 
+        ' The Z touch option ticked after start-up: with the tool setter calibrated the run asks
+        ' first, Cancel stops it before any motion, OK runs it.
         Dim triple = TestHost.Started()
         triple.ProbeData()
         triple.Check(20725, 20734)
-        triple.Probe(10708, X, -5, Y, 10, Z, -5)
+        triple.Host.SetLED(True, 700)
+        triple.Press(10708)
+        Assert.Equal({"Material Offset < 0"}, triple.Press(10719, "Cancel"))
+        Assert.Empty(triple.Gcode())
+        triple.Host.AddSurface(X, -5)
+        triple.Host.AddSurface(Y, 10)
+        triple.Host.AddSurface(Z, -5)
+        triple.Press(10719)
         Assert.Equal(-5.0, triple.Zero(Z))
+        ' A second run lifts Z by 10 from where the first left it, 1 above the new zero.
+        triple.Host.Log.Clear()
+        triple.Host.AddSurface(Y, 15)
+        triple.Press(10719)
+        Assert.Contains("G0 Z11", triple.Gcode())
     End Sub
 
     <Fact>

@@ -155,15 +155,6 @@ Public Class RuleTests
         rig.Fields(20313, -1, 2438, 2)
         Assert.Equal({"Material Offset < 0"}, rig.Press(10672, "Cancel"))
         Assert.Equal("2", rig.Field(2438))
-
-        ' The corner routines read the Z touch option (20734) before they reload the probe data.
-        Dim corner As New TestHost()
-        corner.Check(20734)
-        corner.Plugin.Loop_event()
-        corner.Host.SetLED(True, 700)
-        corner.Press(10708)
-        Assert.Equal({"Material Offset < 0"}, corner.Press(10719, "Cancel"))
-        Assert.Empty(corner.Gcode())
-        Assert.Equal({"status: Auto Zero canceled by user", "status: Auto Zero canceled by user"}, rig.Log().Concat(corner.Log()).Where(Function(l) l.Contains("canceled")))
+        Assert.Equal({"status: Auto Zero canceled by user"}, rig.Log().Where(Function(l) l.Contains("canceled")))
     End Sub
 End Class
