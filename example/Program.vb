@@ -50,8 +50,11 @@ Module Program
                 host.PressStop()
             Case "surface/3"
                 Dim axis As Integer = "XYZ".IndexOf(words(1).ToUpperInvariant())
-                If axis < 0 OrElse words(1).Length <> 1 Then Return False
-                host.AddSurface(axis, Double.Parse(words(2)))
+                Dim values As String() = words(2).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+                If axis < 0 OrElse words(1).Length <> 1 OrElse values.Length > 2 Then Return False
+                host.AddSurface(axis, Double.Parse(values(0)), If(values.Length > 1, Double.Parse(values(1)), 0))
+            Case "gcode/2", "gcode/3"
+                host.Codesync(String.Join(" ", words, 1, words.Length - 1))
             Case "inform/2", "inform/3"
                 Console.WriteLine("reply: " & CStr(Plugin.Informplugin_event(String.Join(" ", words, 1, words.Length - 1))))
             Case "show/3"

@@ -15,11 +15,10 @@ Public Class JobTests
 
     <Fact>
     Public Sub Job02_RestoreTheScreenAtStartUp()
-        Dim profile As String = "[UserCheckboxes]" & vbLf & "20330=True" & vbLf & "20347=True" & vbLf & "20700=True" & vbLf &
+        Dim profile As String = "[Checkboxes]" & vbLf & "86=True" & vbLf & "[UserCheckboxes]" & vbLf & "20330=True" & vbLf & "20347=True" & vbLf & "20700=True" & vbLf &
             "20737=True" & vbLf & "20740=True" & vbLf & "20741=True" & vbLf & "[UserTextFields]" & vbLf & "20327=-12.5" & vbLf &
             "20340=100" & vbLf & "20355=1" & vbLf & "20356=5" & vbLf & "20326=7" & vbLf & "[2022_Jog_Speeds]" & vbLf & "913=1"
         Dim rig As New TestHost(profile)
-        rig.Check(86)
         rig.Plugin.Loop_event()
         Assert.True(rig.Host.Getbuttonstate(10301))
         Assert.True(rig.Host.Getcheckboxstate(True, 20330) AndAlso rig.Host.Getbuttonstate(10330))
@@ -83,13 +82,10 @@ Public Class JobTests
     <Fact>
     Public Sub Job08_SimultaneousScalingAndMirror()
         Dim rig = TestHost.Started()
-        rig.Host.SetLED(True, 246)
         rig.Press(10699)
         Assert.True(rig.Host.Getbuttonstate(10699) AndAlso rig.Host.Getbuttonstate(10721))
-        rig.Host.SetLED(False, 246)
         rig.Press(10721)
         Assert.False(rig.Host.Getbuttonstate(10699) OrElse rig.Host.Getbuttonstate(10721))
-        rig.Host.SetLED(True, 243)
         rig.Press(10722)
         Assert.True(rig.Host.Getbuttonstate(10722))
         Assert.Equal({"host button: 554", "host button: 554", "host button: 547"}, rig.Log())
@@ -118,7 +114,9 @@ Public Class JobTests
     <Fact>
     Public Sub Job10_ZeroZ()
         Dim rig = TestHost.Started()
+        rig.Fields(228, 7)
         rig.Press(10703)
+        Assert.Equal(0.0, rig.Host.GetZpos())
         rig.Host.SetLED(True, 700)
         rig.Fields(20327, -3)
         Assert.Equal({"Tool Setter Calibration!!"}, rig.Press(10703, "Cancel"))
@@ -192,13 +190,12 @@ Public Class JobTests
     <Fact>
     Public Sub Job15_AutomaticZZero()
         Dim rig = ZeroingRig()
-        rig.Fields(20313, 1, 135, 7)
+        rig.Fields(20313, 1)
         rig.Check(20685, 20678)
-        rig.Host.Switchbutton(True, True, 118)
         rig.Press(10672)
         Assert.Equal({"G31 Z-50 F50", "G0 Z-28", "G31 Z-78 F20", "G0 Z-30", "G0 Z10", "F0"}, rig.Gcode())
         Assert.Equal(-34.0, rig.Zero(Z))
-        Assert.Equal({"7", "7"}, {rig.Field(141), rig.Field(165)})
+        Assert.Equal({"-34", "-34"}, {rig.Field(141), rig.Field(165)})
         Assert.Contains("status: Z axis is now zeroed for all offsets G54-G59", rig.Log())
     End Sub
 
@@ -248,9 +245,12 @@ Public Class JobTests
         skew.ProbeData()
         skew.Fields(20348, 20)
         skew.Check(20731, 20732)
-        skew.Probe(10704, X, 10)
-        Assert.Equal({"0.0000°", "0.000000"}, {skew.Field(20366), skew.Field(20367)})
-        Assert.Equal({"G0 Y-20", "G68 A0 B0 R0.000000"}, skew.Gcode().Where(Function(l) l.StartsWith("G0 Y") OrElse l.StartsWith("G68")))
+        ' A surface at X10 that leans back 0.05 per unit of Y: at Y-20 it stands at X11, 1 further
+        ' over the edge distance of 20, atan(1 / 20) = 2.862405°.
+        skew.Host.AddSurface(X, 10, -0.05)
+        skew.Probe(10704)
+        Assert.Equal({"2.8624°", "1.000000"}, {skew.Field(20366), skew.Field(20367)})
+        Assert.Equal({"G0 Y-20", "G68 A0 B0 R2.862405"}, skew.Gcode().Where(Function(l) l.StartsWith("G0 Y") OrElse l.StartsWith("G68")))
     End Sub
 
     <Fact>

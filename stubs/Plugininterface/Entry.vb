@@ -21,7 +21,8 @@ Namespace Plugininterface
         Private ReadOnly profile As New Dictionary(Of String, String)
         Private ReadOnly machine(3) As Double
         Private ReadOnly offset(3) As Double
-        Private ReadOnly surfaces As New List(Of KeyValuePair(Of Integer, Double))
+        ' Probe contact surfaces: axis, position, slope.
+        Private ReadOnly surfaces As New List(Of Tuple(Of Integer, Double, Double))
         Private motionmode As Integer = 0
         Private distancemode As Integer = 90
         Private stoppressed, macrostopped As Boolean
@@ -32,8 +33,10 @@ Namespace Plugininterface
         Public ReadOnly Log As New List(Of String)
 
         ' profilefile: the host's profile, an INI-style text file that Readkey reads; Nothing for none.
+        ' Its section [Checkboxes] holds the host's own saved checkboxes, set at power-up.
         Public Sub New(Optional ByVal profilefile As String = Nothing)
             leds.Add(18)
+            buttons.Add(118)
             fields(232) = "100%"
             For n As Integer = 2438 To 2441
                 fields(n) = "1"
@@ -46,7 +49,9 @@ Namespace Plugininterface
                     section = line.Substring(1, line.Length - 2)
                 ElseIf line.Contains("=") Then
                     Dim i As Integer = line.IndexOf("="c)
-                    profile(section & "|" & line.Substring(0, i).Trim()) = line.Substring(i + 1).Trim()
+                    Dim key As String = line.Substring(0, i).Trim(), value As String = line.Substring(i + 1).Trim()
+                    profile(section & "|" & key) = value
+                    If section = "Checkboxes" AndAlso value = "True" Then checkboxes.Add(CInt(key))
                 End If
             Next
         End Sub
@@ -81,6 +86,7 @@ Namespace Plugininterface
             SyncLock fields
                 If fieldnumber >= 226 AndAlso fieldnumber <= 229 Then Return CStr(machine(fieldnumber - 226) - offset(fieldnumber - 226))
                 If fieldnumber = 873 Then Return CStr(machine(2))
+                If fieldnumber = 135 Then Return CStr(offset(2))
                 Dim value As String = Nothing
                 If fields.TryGetValue(fieldnumber, value) Then Return value
                 Return ""
@@ -164,9 +170,18 @@ Namespace Plugininterface
             Report("status: " & message)
         End Sub
 
-        ' A press of one of the host's buttons: recorded, nothing else.
+        ' A press of one of the host's buttons: recorded; 102 zeroes Z, 547 flips LED 243 (mirror),
+        ' 554 flips LED 246 (simultaneous scaling).
         Public Sub Callbutton(ByVal buttonnumber As Integer)
             Report("host button: " & buttonnumber)
+            Select Case buttonnumber
+                Case 102
+                    SyncLock fields
+                        offset(2) = machine(2)
+                    End SyncLock
+                Case 547 : SetLED(Not GetLED(243), 243)
+                Case 554 : SetLED(Not GetLED(246), 246)
+            End Select
         End Sub
 
         Public Sub Setoutpin(ByVal port As Integer, ByVal pin As Integer)
@@ -195,9 +210,10 @@ Namespace Plugininterface
 
         '---------------------------------------- machine
         ' A probe contact surface across axis (0 = X, 1 = Y, 2 = Z, 3 = A) at a machine coordinate.
-        Public Sub AddSurface(ByVal axis As Integer, ByVal position As Double)
+        ' Its position moves by slope per unit of machine Y for an X surface, of machine X for others.
+        Public Sub AddSurface(ByVal axis As Integer, ByVal position As Double, Optional ByVal slope As Double = 0)
             SyncLock surfaces
-                surfaces.Add(New KeyValuePair(Of Integer, Double)(axis, position))
+                surfaces.Add(Tuple.Create(axis, position, slope))
             End SyncLock
         End Sub
 
@@ -306,12 +322,13 @@ Namespace Plugininterface
         ' the X/Y/Z work position there; crossing none it ends at its target with var 5060 = 1.
         Private Function ProbeEnd(ByVal target As Double()) As Double()
             Dim nearest As Double = 2
-            Dim contact As New KeyValuePair(Of Integer, Double)
+            Dim contact As Tuple(Of Integer, Double, Double) = Nothing
             SyncLock surfaces
-                For Each surface As KeyValuePair(Of Integer, Double) In surfaces
-                    Dim travel As Double = target(surface.Key) - machine(surface.Key)
+                For Each surface As Tuple(Of Integer, Double, Double) In surfaces
+                    Dim other As Integer = If(surface.Item1 = 0, 1, 0)
+                    Dim travel As Double = target(surface.Item1) - machine(surface.Item1) - surface.Item3 * (target(other) - machine(other))
                     If travel <> 0 Then
-                        Dim part As Double = (surface.Value - machine(surface.Key)) / travel
+                        Dim part As Double = (surface.Item2 + surface.Item3 * machine(other) - machine(surface.Item1)) / travel
                         If part > 0 AndAlso part <= 1 AndAlso part < nearest Then
                             nearest = part
                             contact = surface
@@ -325,7 +342,7 @@ Namespace Plugininterface
                     For axis As Integer = 0 To 3
                         target(axis) = machine(axis) + (target(axis) - machine(axis)) * nearest
                     Next
-                    target(contact.Key) = contact.Value
+                    target(contact.Item1) = contact.Item2 + contact.Item3 * target(If(contact.Item1 = 0, 1, 0))
                     For axis As Integer = 0 To 2
                         vars(5061 + axis) = target(axis) - offset(axis)
                     Next
