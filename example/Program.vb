@@ -48,6 +48,8 @@ Module Program
                 Loop Until host.IdleFor(300)
             Case "stop/1"
                 host.PressStop()
+            Case "stop/2"
+                host.PressStop(Integer.Parse(words(1)))
             Case "surface/3"
                 Dim axis As Integer = "XYZ".IndexOf(words(1).ToUpperInvariant())
                 Dim values As String() = words(2).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)

@@ -25,7 +25,8 @@ Namespace Plugininterface
         Private ReadOnly surfaces As New List(Of Tuple(Of Integer, Double, Double))
         Private motionmode As Integer = 0
         Private distancemode As Integer = 90
-        Private stoppressed, macrostopped As Boolean
+        Private macrostopped As Boolean
+        Private stopafter As Integer = -1
         Private lastcall As Date = Date.Now
         Private waiting As Integer
 
@@ -217,9 +218,10 @@ Namespace Plugininterface
             End SyncLock
         End Sub
 
-        ' The host's Stop button: the next G-code line ends stopped.
-        Public Sub PressStop()
-            stoppressed = True
+        ' The host's Stop button, pressed while the given number of G-code lines still run first:
+        ' the line after them ends stopped.
+        Public Sub PressStop(Optional ByVal afterlines As Integer = 0)
+            stopafter = afterlines
         End Sub
 
         Public Sub StopWithDeccel()
@@ -269,12 +271,13 @@ Namespace Plugininterface
 
         Public Sub Codesync(ByVal line As String)
             macrostopped = False
-            If stoppressed Then
-                stoppressed = False
+            If stopafter = 0 Then
                 macrostopped = True
                 Report("gcode: " & line & " (stopped)")
+                stopafter = -1
                 Return
             End If
+            If stopafter > 0 Then stopafter -= 1
             Report("gcode: " & line)
             Dim words As String() = line.ToUpperInvariant().Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
             ' G68's A and B words are the centre of rotation, not a move; rotation is only recorded.
