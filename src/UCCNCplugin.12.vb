@@ -454,6 +454,13 @@ Partial Public Class UCCNCplugin
         End If
         MyProcThread()
 
+        If Stopflag Then
+            Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
+            RestoreScale()
+            Stopflag = False
+            Exit Sub
+        End If
+
         ' now start probing Y axis
         ' probe down for edge
 

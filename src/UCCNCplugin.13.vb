@@ -67,8 +67,8 @@ Partial Public Class UCCNCplugin
             Stopflag = False
             Exit Sub
         End If
-        ' A value of 1 in variable 5060 is treated as a failed probe. This path returns without
-        ' the RestoreScale, F and G91 steps that the stop exits and the normal end run.
+        ' A value of 1 in variable 5060 is treated as a failed probe. ProbeFail then puts back the
+        ' feed, modes and scaling.
         If ProbeFinished = 1 Then
             ProbeFail()
             Exit Sub

@@ -43,7 +43,7 @@ Partial Public Class UCCNCplugin
         ' ProbeDelay is in seconds and Wait takes milliseconds, so 0.5 gives 500.
         If ProbeDelay > 0 Then Controller.Wait(Math.Round(ProbeDelay * 1000))  'Insert Delay if set
         ' Targets are built as absolute coordinates from field 226 plus or minus ProbeDist, so G90
-        ' must be active. G91 is restored only on normal completion.
+        ' must be active. G91 is restored at the end, or by RestoreScale or ProbeFail on an abort.
         If OrigDistMode = 91 Then                                             'Check if we are in G91 (Incremental mode)
             gcodestr = "G90"                                                  'Switch to G90 (absolute) if in G91 (incremental mode)
             MyProcThread()

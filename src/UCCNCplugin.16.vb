@@ -256,7 +256,7 @@ Partial Public Class UCCNCplugin
 
     ''' <summary>
     ''' Reports a probe move that ended without triggering the input. It then puts back the feed,
-    ''' motion mode and scaling saved before probing. Each command is placed in gcodestr before
+    ''' motion mode, G91 and scaling saved before probing. Each command is placed in gcodestr before
     ''' MyProcThread is called.
     ''' </summary>
     Public Sub ProbeFail()
@@ -277,6 +277,10 @@ Partial Public Class UCCNCplugin
         ' Only G1 is re-issued. Any other saved motion mode is left as probing set it.
         If OrigMotionMode = 1 Then
             gcodestr = "G" & OrigMotionMode
+            Call MyProcThread()
+        End If
+        If OrigDistMode = 91 Then
+            gcodestr = "G91"
             Call MyProcThread()
         End If
         ' Scaling is restored only when at least one saved axis scale differs from 1.

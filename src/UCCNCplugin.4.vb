@@ -4440,6 +4440,12 @@ Partial Public Class UCCNCplugin
                     ZNew = Controller.Getvar(5063) 'real machine coordinate of contact position
                     gcodestr = "G0 Z" & ZNew
                     MyProcThread()
+                    If Stopflag Then
+                        Controller.AddStatusmessage("Stop Button Pressed - Calibration aborted.")
+                        RestoreScale()
+                        Stopflag = False
+                        Exit Try
+                    End If
                     Controller.Setfield(True, ProbeNewZLen, 228)
                     Controller.Validatefield(True, 228)
                     If AllOffsets = True Then
@@ -4899,6 +4905,12 @@ Partial Public Class UCCNCplugin
                     ZNew = ZNew + ProbeRetract
                     gcodestr = "G0 Z" & ZNew 'lift the tool retract distance
                     MyProcThread()
+                    If Stopflag Then
+                        Controller.AddStatusmessage("Stop Button Pressed - Auto Zero aborted.")
+                        RestoreScale()
+                        Stopflag = False
+                        Exit Try
+                    End If
                     ZNew = Controller.Getfielddouble(True, 228) - ProbeDist
                     Controller.AddStatusmessage("Final Probe for Z zero ....")
                     gcodestr = "G31 Z" & ZNew & " F" & ProbeFastFeed 'lower the tool until probe contact is made
@@ -5624,6 +5636,8 @@ Partial Public Class UCCNCplugin
 
             End Select
         Catch ex As Exception
+            Controller.AddStatusmessage("Error - " & ex.Message)
+            If scaleflag Then RestoreScale()
         End Try
         IsInBPE = False
     End Sub

@@ -40,11 +40,9 @@ Partial Public Class UCCNCplugin
                 If Controller.Getcheckboxstate(True, 20731) = False Then
                     If Controller.Getcheckboxstate(True, 20726) = False Then Controller.Callbutton(10726)
                 Else
-                    ' After the press, the second test reads the box again, so another press is
-                    ' sent only if 20730 is still clear.
                     If Controller.Getcheckboxstate(True, 20730) = False Then Controller.Callbutton(10730)
                     Controller.SetLED(True, 826)
-                    If Controller.Getcheckboxstate(True, 20730) = False Then Controller.Callbutton(10730)
+                    If Controller.Getcheckboxstate(True, 20726) = True Then Controller.Callbutton(10726)
                 End If
                 ' The pairs this side mode does not use get their LED lit and their box cleared.
                 ' Pair 826 is not in this list because the 20731 branch above handles it.
@@ -87,7 +85,7 @@ Partial Public Class UCCNCplugin
                 Else
                     If Controller.Getcheckboxstate(True, 20730) = False Then Controller.Callbutton(10730)
                     Controller.SetLED(True, 827)
-                    If Controller.Getcheckboxstate(True, 20730) = False Then Controller.Callbutton(10730)
+                    If Controller.Getcheckboxstate(True, 20727) = True Then Controller.Callbutton(10727)
                 End If
                 Controller.SetLED(True, 825)
                 If Controller.Getcheckboxstate(True, 20725) = True Then Controller.Callbutton(10725)
@@ -128,7 +126,7 @@ Partial Public Class UCCNCplugin
                 Else
                     If Controller.Getcheckboxstate(True, 20730) = False Then Controller.Callbutton(10730)
                     Controller.SetLED(True, 828)
-                    If Controller.Getcheckboxstate(True, 20730) = False Then Controller.Callbutton(10730)
+                    If Controller.Getcheckboxstate(True, 20728) = True Then Controller.Callbutton(10728)
                 End If
                 Controller.SetLED(True, 825)
                 If Controller.Getcheckboxstate(True, 20725) = True Then Controller.Callbutton(10725)
@@ -169,7 +167,7 @@ Partial Public Class UCCNCplugin
                 Else
                     If Controller.Getcheckboxstate(True, 20730) = False Then Controller.Callbutton(10730)
                     Controller.SetLED(True, 829)
-                    If Controller.Getcheckboxstate(True, 20730) = False Then Controller.Callbutton(10730)
+                    If Controller.Getcheckboxstate(True, 20729) = True Then Controller.Callbutton(10729)
                 End If
                 Controller.SetLED(True, 825)
                 If Controller.Getcheckboxstate(True, 20725) = True Then Controller.Callbutton(10725)
@@ -537,6 +535,8 @@ Partial Public Class UCCNCplugin
                 ' example, if only 20726 was checked, 20725 is pressed here, 20726 is then
                 ' cleared, and 20725 ends up the only box checked.
                 If Controller.Getcheckboxstate(True, 20725) =  _
+                False And Controller.Getcheckboxstate(True, 20728) =  _
+                False And Controller.Getcheckboxstate(True, 20729) =  _
                 False And Controller.Getcheckboxstate(True, 20730) = False Then
                     Controller.Callbutton(10725)
                 End If
@@ -572,9 +572,11 @@ Partial Public Class UCCNCplugin
                 If Controller.GetLED(828) = True Then Controller.SetLED(False, 828)
                 If Controller.GetLED(829) = True Then Controller.SetLED(False, 829)
                 If Controller.GetLED(830) = True Then Controller.SetLED(False, 830)
-                ' Same rule as the Y pocket block: 20725 is pressed unless 20725 or 20730 is
-                ' already checked.
+                ' Same rule as the Y pocket block: 20725 is pressed unless 20725, 20728, 20729 or
+                ' 20730 is already checked.
                 If Controller.Getcheckboxstate(True, 20725) =  _
+                False And Controller.Getcheckboxstate(True, 20728) =  _
+                False And Controller.Getcheckboxstate(True, 20729) =  _
                 False And Controller.Getcheckboxstate(True, 20730) = False Then
                     Controller.Callbutton(10725)
                 End If

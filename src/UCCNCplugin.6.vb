@@ -541,7 +541,7 @@ Partial Public Class UCCNCplugin
             End If
         End If
         If EdgeProbe = True Then
-            G68angle = Math.Atan((X2Pos - X1Pos) / EdgeLength)
+            G68angle = Math.Atan((X1Pos - X2Pos) / EdgeLength)
             G68angle = G68angle * (180 / Math.PI)
             Controller.Setfieldtext(True, G68angle.ToString("0.0000") + "°", 20366)
             Controller.Validatefield(True, 20366)

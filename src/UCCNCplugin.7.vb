@@ -211,6 +211,12 @@ Public Sub Probe_Y_Minus()
         If TipRadius > 0 Then YNew = YNew + TipRadius
         gcodestr = "G1 Y" & CStr(YNew) & " F" & CStr(ProbeFeed)
         MyProcThread()
+        If Stopflag = True Then
+            Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
+            RestoreScale()
+            Stopflag = False
+            Exit Sub
+        End If
 
         Y2Pos = YNew - (ProbeD / 2)
 
@@ -283,10 +289,10 @@ Public Sub Probe_Y_Minus()
 
     If EdgeProbe = True Then
         ' Angle of the edge from the two touches spaced EdgeLength apart along X, converted from
-        ' radians to degrees. Example: Y2Pos - Y1Pos = 0.1 over EdgeLength = 50 gives atan(0.002)
-        ' ≈ 0.1146°. An EdgeLength of 0 makes the quotient infinite, giving ±90°, or NaN when both
-        ' points match.
-        G68angle = Atan((Y2Pos - Y1Pos) / EdgeLength)
+        ' radians to degrees. The second point lies in minus X, so Y1Pos - Y2Pos = 0.1 over
+        ' EdgeLength = 50 gives atan(0.002) ≈ 0.1146°. An EdgeLength of 0 makes the quotient
+        ' infinite, giving ±90°, or NaN when both points match.
+        G68angle = Atan((Y1Pos - Y2Pos) / EdgeLength)
         G68angle = (G68angle * 57.29577951308232)
         Controller.Setfieldtext(True, G68angle.ToString("0.0000") & "°", 20366)
         Controller.Validatefield(True, 20366)

@@ -131,7 +131,6 @@ Partial Public Class UCCNCplugin
             Stopflag = True
             Exit Sub
         End If
-        thrMyProc = Nothing
     End Sub
 
     ''' <summary>
@@ -164,10 +163,10 @@ Partial Public Class UCCNCplugin
     Private Sub MyListProcThread()
 
         Controller.Codelist(gcodelist)
-        StopCheck()
         Do While IsMoving()
             System.Threading.Thread.Sleep(5)
         Loop
+        StopCheck()
 
         gcodelist.Clear()
     End Sub
@@ -268,6 +267,11 @@ Partial Public Class UCCNCplugin
             Controller.Setfield(True, OrigZScale, 2440)
             Controller.Validatefield(True, 2440)
         End If
+        ' A run that ends early, stopped or on a failed probe, after its G90 gets G91 back here.
+        If (Stopflag Or ProbeFinished = 1) And OrigDistMode = 91 And Controller.Getactualmodalcode(3) <> 91 Then
+            gcodestr = "G91"
+            MyProcThread()
+        End If
         scaleflag = False
     End Sub
 
@@ -297,9 +301,8 @@ Partial Public Class UCCNCplugin
         TripleEdgeXY = Controller.Getfielddouble(True, 20352)
         ProbeXYFeed = Controller.Getfielddouble(True, 20353)
         ProbeZFeed = Controller.Getfielddouble(True, 20354)
-        ' CInt throws if the field text is not a whole-number value, for example when it is empty.
-        AirPin = CInt(Controller.Getfield(True, 20356))
-        AirPort = CInt(Controller.Getfield(True, 20355))
+        AirPin = Controller.Getfieldint(True, 20356)
+        AirPort = Controller.Getfieldint(True, 20355)
         ProbeFeed = Controller.Getfielddouble(True, 20340)
         SlowFeed = Controller.Getfielddouble(True, 20341)
         ProbeDist = Controller.Getfielddouble(True, 20342)

@@ -109,6 +109,9 @@ Public Class JobTests
         Assert.Equal("100", rig.Field(2027))
         rig.Press(10701)
         Assert.Equal("5000", rig.Field(2027))
+        rig.Fields(20328, "x")
+        rig.Press(10701)
+        Assert.Equal("status: Error - Conversion from string ""x"" to type 'Double' is not valid.", rig.Log().Last())
     End Sub
 
     <Fact>
@@ -211,6 +214,15 @@ Public Class JobTests
         Assert.False(rig.Host.Getbuttonstate(10705))
         Assert.Empty(Enumerable.Range(825, 6).Where(Function(l) rig.Host.GetLED(l)))
         Assert.Equal("", rig.Field(20369))
+
+        ' With edge probing on, a side mode clears its own zero option; a Y-only mode leaves a
+        ' Y zero option that is already checked.
+        rig.Check(20731, 20726, 20728)
+        rig.Host.Log.Clear()
+        rig.Press(10704)
+        rig.Press(10716)
+        rig.Press(10717)
+        Assert.Equal({"host button: 10730", "host button: 10726", "host button: 10728", "host button: 10726", "host button: 10726"}, rig.Log())
     End Sub
 
     <Fact>
@@ -251,6 +263,17 @@ Public Class JobTests
         skew.Probe(10704)
         Assert.Equal({"2.8624°", "1.000000"}, {skew.Field(20366), skew.Field(20367)})
         Assert.Equal({"G0 Y-20", "G68 A0 B0 R2.862405"}, skew.Gcode().Where(Function(l) l.StartsWith("G0 Y") OrElse l.StartsWith("G68")))
+        ' The same turn seen from the X- and Y- sides: the left edge leans back alike, the lower
+        ' edge rises 0.05 per unit of X.
+        For Each side As Double() In {({10705, X, -10, -0.05}), ({10707, Y, -10, 0.05})}
+            skew = TestHost.Started()
+            skew.ProbeData()
+            skew.Fields(20348, 20)
+            skew.Check(20731, 20732)
+            skew.Host.AddSurface(CInt(side(1)), side(2), side(3))
+            skew.Probe(CInt(side(0)))
+            Assert.Equal("2.8624°", skew.Field(20366))
+        Next
     End Sub
 
     <Fact>

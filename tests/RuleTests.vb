@@ -46,6 +46,9 @@ Public Class RuleTests
         ' A probe diameter of 0 takes the current tool's diameter.
         Dim tool = EdgeProbe(Sub(r) r.Fields(20346, 0, 897, 2, 2502, 4))
         Assert.Equal("12.000000", tool.Field(20360))
+        ' The air pin fields are read only for air by pin; text there does not stop the run.
+        Dim air = EdgeProbe(Sub(r) r.Fields(20356, "x"))
+        Assert.Equal("11.000000", air.Field(20360))
     End Sub
 
     <Fact>
@@ -74,6 +77,26 @@ Public Class RuleTests
         rig.Host.PressStop()
         rig.Press(10676)
         Assert.Equal({"gcode: G0 X0 Y0 A0 (stopped)", "status: Stop Button Pressed - Goto Zero stopped."}, rig.Log())
+
+        ' A stop while the boss routine lowers Z to the Y walls.
+        rig = TestHost.Started()
+        rig.ProbeData()
+        rig.Host.PressStop(11)
+        rig.Probe(10712, 0, -10, 0, -30, 1, 15, 1, -10)
+        Assert.Equal({"gcode: G0 Z0 (stopped)", "status: Stop Button Pressed - Probing Aborted."}, rig.Log().SkipWhile(Function(l) Not l.EndsWith("(stopped)")))
+
+        ' Stops while auto Z zero retracts for its second touch and while calibration moves to
+        ' the contact: the run ends there and sets no Z.
+        For Each stopped As Object() In {({10672, 1, "G0 Z-28", "Auto Zero"}), ({10671, 3, "G0 Z-30", "Calibration"})}
+            rig = TestHost.Started()
+            rig.Fields(20301, 5, 20304, 10, 20305, 50, 20306, 2, 20309, 50, 20310, 20)
+            rig.Host.AddSurface(2, -30)
+            rig.Host.PressStop(CInt(stopped(1)))
+            rig.Press(CInt(stopped(0)))
+            Assert.Equal({"gcode: " & CStr(stopped(2)) & " (stopped)", "status: Stop Button Pressed - " & CStr(stopped(3)) & " aborted."},
+                         rig.Log().SkipWhile(Function(l) Not l.EndsWith("(stopped)")))
+            Assert.Equal(0.0, rig.Zero(2))
+        Next
     End Sub
 
     <Fact>
@@ -98,6 +121,19 @@ Public Class RuleTests
         Assert.Equal({"G90", "G31 X20 F100"}, rig.Gcode().Take(2))
         Assert.Equal("G91", rig.Gcode().Last())
         Assert.Equal("11.000000", rig.Field(20360))
+
+        ' Also when a stop or a probe without contact ends the run.
+        rig = EdgeProbe(Sub(r)
+                            r.Host.Codesync("G91")
+                            r.Host.PressStop(1)
+                        End Sub)
+        Assert.Equal({"G90", "G31 X20 F100 (stopped)", "G91"}, rig.Gcode())
+        rig = TestHost.Started()
+        rig.ProbeData()
+        rig.Host.Codesync("G91")
+        rig.Press(10704)
+        rig.Press(10719)
+        Assert.Equal("G91", rig.Gcode().Last())
     End Sub
 
     <Fact>
