@@ -4236,10 +4236,17 @@ Partial Public Class UCCNCplugin
                         gcodelist.Add("G" & OrigMotionMode)
                     End If
                     MyListProcThread()
+                    If Stopflag Then
+                        Controller.AddStatusmessage("Stop Button Pressed - Tool Change Position stopped.")
+                        If OrigDistMode = 91 Then
+                            gcodestr = "G91"
+                            MyProcThread()
+                        End If
+                    End If
                     If OrigXScale <> 1 Or OrigYScale <> 1 Or OrigZScale <> 1 Then
                         RestoreScale()
                     End If
-                    Controller.AddStatusmessage("Machine moved to Tool Change Position.")
+                    If Not Stopflag Then Controller.AddStatusmessage("Machine moved to Tool Change Position.")
                     Stopflag = False
                 Case 10676     '/////////////////////////////////////////////////// Goto Zero Start
 
@@ -4281,6 +4288,10 @@ Partial Public Class UCCNCplugin
                         MyListProcThread()
                         If Stopflag Then
                             Controller.AddStatusmessage("Stop Button Pressed - Goto Zero stopped.")
+                            If OrigDistMode = 91 Then
+                                gcodestr = "G91"
+                                MyProcThread()
+                            End If
                             Stopflag = False
                         Else
                             Controller.AddStatusmessage("GoTo Zero Complete.")

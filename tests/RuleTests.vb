@@ -134,6 +134,17 @@ Public Class RuleTests
         rig.Press(10704)
         rig.Press(10719)
         Assert.Equal("G91", rig.Gcode().Last())
+
+        ' Go to zero and the tool-change position stopped on their way.
+        For Each button As Integer In {10676, 10670}
+            rig = TestHost.Started()
+            rig.Fields(226, 5)
+            rig.Host.Codesync("G91")
+            rig.Host.PressStop(1)
+            rig.Press(button)
+            Assert.Equal("G91", rig.Gcode().Last())
+            Assert.Equal({"Stop Button Pressed"}, rig.Log().Where(Function(l) l.StartsWith("status: ")).Select(Function(l) l.Substring(8, 19)))
+        Next
     End Sub
 
     <Fact>
