@@ -4238,10 +4238,7 @@ Partial Public Class UCCNCplugin
                     MyListProcThread()
                     If Stopflag Then
                         Controller.AddStatusmessage("Stop Button Pressed - Tool Change Position stopped.")
-                        If OrigDistMode = 91 Then
-                            gcodestr = "G91"
-                            MyProcThread()
-                        End If
+                        RestoreScale()
                     End If
                     If OrigXScale <> 1 Or OrigYScale <> 1 Or OrigZScale <> 1 Then
                         RestoreScale()
@@ -4288,10 +4285,7 @@ Partial Public Class UCCNCplugin
                         MyListProcThread()
                         If Stopflag Then
                             Controller.AddStatusmessage("Stop Button Pressed - Goto Zero stopped.")
-                            If OrigDistMode = 91 Then
-                                gcodestr = "G91"
-                                MyProcThread()
-                            End If
+                            RestoreScale()
                             Stopflag = False
                         Else
                             Controller.AddStatusmessage("GoTo Zero Complete.")

@@ -172,7 +172,7 @@ Public Class JobTests
 
     ' Touch plate and tool setter: Z surface at machine -30, plate 5 thick, clearance plane 10,
     ' probing distance 50, retract 2, feeds 50 and 20, Z clearance 2, setter at machine X100 Y50.
-    Private Shared Function ZeroingRig() As TestHost
+    Friend Shared Function ZeroingRig() As TestHost
         Dim rig = TestHost.Started()
         rig.Fields(20301, 5, 20304, 10, 20305, 50, 20306, 2, 20309, 50, 20310, 20, 20311, 2, 20302, 100, 20303, 50)
         rig.Host.AddSurface(2, -30)

@@ -88,9 +88,7 @@ Public Class RuleTests
         ' Stops while auto Z zero retracts for its second touch and while calibration moves to
         ' the contact: the run ends there and sets no Z.
         For Each stopped As Object() In {({10672, 1, "G0 Z-28", "Auto Zero"}), ({10671, 3, "G0 Z-30", "Calibration"})}
-            rig = TestHost.Started()
-            rig.Fields(20301, 5, 20304, 10, 20305, 50, 20306, 2, 20309, 50, 20310, 20)
-            rig.Host.AddSurface(2, -30)
+            rig = JobTests.ZeroingRig()
             rig.Host.PressStop(CInt(stopped(1)))
             rig.Press(CInt(stopped(0)))
             Assert.Equal({"gcode: " & CStr(stopped(2)) & " (stopped)", "status: Stop Button Pressed - " & CStr(stopped(3)) & " aborted."},
