@@ -14,7 +14,6 @@ Partial Public Class UCCNCplugin
         Dim ProbeSafeZPos, ProbeZPos, ZHomePos, ProbeSafeZ, ProbeDefThickness, ProbeXPosOffset, ProbeYPosOffset As Double
         Dim ProbeZClrPlane, ProbeAbsZPos, ProbeRefZPos, ProbeZClr, ProbeRetract, SafeZFeed, ClrPlaneFeed As Double
         Dim ProbeSlowFeed, ProbeFastFeed, ProbeNewZLen, probevalue, ProbeMaterialOffset As Double
-        Dim ButtonName As String
 
         Try
 
@@ -26,8 +25,8 @@ Partial Public Class UCCNCplugin
             delayhigh = Controller.Getcheckboxstate(True, 20332)
             returnstart = Controller.Getcheckboxstate(True, 20333)
             ProbeSafeZPos = Controller.Getfielddouble(True, 20300) 'Safe Z position in machine coordinates
-            OrigDistMode = CInt(Controller.Getactualmodalcode(3))
-            OrigMotionMode = CInt(Controller.Getactualmodalcode(1))
+            OrigDistMode = Controller.Getactualmodalcode(3)
+            OrigMotionMode = Controller.Getactualmodalcode(1)
 
             CurrentFeed = Controller.Getfielddouble(True, 867) 'Current feed Value                                             
             feedOR = Controller.Getfield(True, 232)
@@ -82,7 +81,6 @@ Partial Public Class UCCNCplugin
             WarnMaterialOffset = Controller.Getcheckboxstate(True, 20686)
             ignoretc = Controller.Getcheckboxstate(True, 20687)
             pausewhendone = Controller.Getcheckboxstate(True, 20677) 'Determines if program should pause when probing routine is finished
-            ButtonName = ""
             Select Case ButtonNumber
 
                 Case 10301 '//////////////////////////////////////////////////////////  Select Probe Mode Version Number

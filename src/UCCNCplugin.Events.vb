@@ -8,12 +8,8 @@ Partial Public Class UCCNCplugin
     ' This is an optional function if you provide it, the main program can call it
     ' if you don't provide this function then the call for this function will return a nothing object
     Public Function Informplugin_event(ByVal Message As Object) As Object
-        Dim ReString As String
-
         ' The reply is fixed; Message is never read.
-        ReString = "Return string by Plugintest"
-
-        Return ReString
+        Return "Return string by Plugintest"
     End Function
 
     ' This optional procedure is called when the main program sends a message.

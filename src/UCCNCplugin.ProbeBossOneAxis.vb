@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports Plugininterface
 Imports System
 Imports System.Math
 Imports System.Windows.Forms

@@ -1,6 +1,4 @@
-Imports System.Runtime.InteropServices
 Imports System.Windows.Forms
-Imports Plugininterface
 
 Partial Public Class UCCNCplugin
 

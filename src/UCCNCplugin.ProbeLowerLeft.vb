@@ -1,4 +1,3 @@
-Imports Plugininterface
 Imports System.Windows.Forms
 
 Partial Public Class UCCNCplugin

@@ -1,4 +1,3 @@
-Imports Plugininterface
 
 Partial Public Class UCCNCplugin
 

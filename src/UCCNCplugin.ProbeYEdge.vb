@@ -293,7 +293,7 @@ Public Sub Probe_Y_Minus()
         ' EdgeLength = 50 gives atan(0.002) ≈ 0.1146°. An EdgeLength of 0 makes the quotient
         ' infinite, giving ±90°, or NaN when both points match.
         G68angle = Atan((Y1Pos - Y2Pos) / EdgeLength)
-        G68angle = (G68angle * 57.29577951308232)
+        G68angle = G68angle * (180 / Math.PI)
         Controller.Setfieldtext(True, G68angle.ToString("0.0000") & "°", 20366)
         Controller.Validatefield(True, 20366)
         ' Field 20367 shows the Y difference between the two edge points less YOffset.
@@ -593,7 +593,7 @@ Public Sub Probe_Y_Plus()
 
     If EdgeProbe = True Then
         G68angle = Atan((Y2Pos - Y1Pos) / EdgeLength)
-        G68angle = (G68angle * 57.29577951308232)
+        G68angle = G68angle * (180 / Math.PI)
         Controller.Setfieldtext(True, G68angle.ToString("0.0000") & "°", 20366)
         Controller.Validatefield(True, 20366)
         Controller.Setfieldtext(True, (Y2Pos - Y1Pos - YOffset).ToString("0.000000"), 20367)

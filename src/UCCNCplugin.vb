@@ -6,7 +6,6 @@ Partial Public Class UCCNCplugin
     Dim IsMovingFlag As Boolean = False
     Dim Statusflag As Boolean
     Dim Stopflag As Boolean = False
-    Friend abortflag As Boolean = False
     Dim gcodelist As New List(Of String)
     Dim gcodestr As String = ""
     Dim OrigXScale As Double = 1
@@ -74,7 +73,6 @@ Partial Public Class UCCNCplugin
     Dim YOffset As Double
     Dim X1Pos, X2Pos, Y1Pos, Y2Pos, Z1Pos As Double
     Dim G68angle As Double
-    Dim EdgeOffset As Double
     Dim ProbeDataFlag As Boolean = False
     Dim ProbeFinished As Integer = 0
     Dim ProbeActive As Boolean = False
