@@ -8,12 +8,12 @@ Partial Public Class UCCNCplugin
         IsInBPE = True
 
         Dim GotoZeroSkipZ, GotoZeroUseSafeZ, TCUseSafeZ, ProbeSaved, delaylow, delayhigh, returnstart As Boolean
-        Dim probeconfig1, probeconfig2, probeconfig3, probeconfig4, probeconfig5, probeconfig6 As Boolean
+        Dim Offset1Active, Offset2Active, Offset3Active, Offset4Active, Offset5Active, Offset6Active As Boolean
         Dim AllOffsets, ClrPlaneAbsolute, ClrPlaneIncremental, ClrPlaneMachine, ProbeUseSafeZ, ProbeUseAbsZPos As Boolean
         Dim UseSafeZFeed, UseClrPlaneFeed, UseMaterialOffset, WarnMaterialOffset, ignoretc, pausewhendone As Boolean
         Dim ProbeSafeZPos, ProbeZPos, ZHomePos, ProbeSafeZ, ProbeDefThickness, ProbeXPosOffset, ProbeYPosOffset As Double
         Dim ProbeZClrPlane, ProbeAbsZPos, ProbeRefZPos, ProbeZClr, ProbeRetract, SafeZFeed, ClrPlaneFeed As Double
-        Dim ProbeSlowFeed, ProbeFastFeed, ProbeNewZLen, probevalue, ProbeMaterialOffset As Double
+        Dim ProbeSlowFeed, ProbeFastFeed, ProbeNewZLen, ActiveZOffset, ProbeMaterialOffset As Double
 
         Try
 
@@ -44,12 +44,12 @@ Partial Public Class UCCNCplugin
             nexttool = Controller.Getfieldint(True, 20326) 'Get next tool number
 
 
-            probeconfig1 = Controller.Getbuttonstate(118)
-            probeconfig2 = Controller.Getbuttonstate(119)
-            probeconfig3 = Controller.Getbuttonstate(120)
-            probeconfig4 = Controller.Getbuttonstate(121)
-            probeconfig5 = Controller.Getbuttonstate(122)
-            probeconfig6 = Controller.Getbuttonstate(123)
+            Offset1Active = Controller.Getbuttonstate(118)
+            Offset2Active = Controller.Getbuttonstate(119)
+            Offset3Active = Controller.Getbuttonstate(120)
+            Offset4Active = Controller.Getbuttonstate(121)
+            Offset5Active = Controller.Getbuttonstate(122)
+            Offset6Active = Controller.Getbuttonstate(123)
             AllOffsets = Controller.Getcheckboxstate(True, 20678)
             ProbeZPos = Controller.Getfielddouble(True, 873)
             ZHomePos = Controller.Getfielddouble(True, 37)
@@ -75,7 +75,7 @@ Partial Public Class UCCNCplugin
             ProbeSlowFeed = Controller.Getfielddouble(True, 20309)
             ProbeFastFeed = Controller.Getfielddouble(True, 20310)
             ProbeNewZLen = 0
-            probevalue = 0
+            ActiveZOffset = 0
             UseMaterialOffset = Controller.Getcheckboxstate(True, 20685)
             ProbeMaterialOffset = Controller.Getfielddouble(True, 20313)
             WarnMaterialOffset = Controller.Getcheckboxstate(True, 20686)
@@ -4026,67 +4026,67 @@ Partial Public Class UCCNCplugin
 
                 Case 10700 '/////////////////////////////////////////////////// Increment Button up            ////////////////////////////////
 
-                    Dim setspeedx, setspeedy, setspeedz, setspeeda, setspeedb, setspeedc, setspeedu, setspeedv, setspeedw As Double
-                    Dim setzero, setone, settwo As Double
-                    Dim ssajustsx, ssajustsz As Double
+                    Dim MagSpeed1, MagSpeed2, MagSpeed3, MagSpeed4, MagSpeed5, MagSpeed6, LaserSpeed1, LaserSpeed2, LaserSpeed3 As Double
+                    Dim LaserSpeed4, LaserSpeed5, LaserSpeed6 As Double
+                    Dim CurrentMagSpeed, CurrentLaserSpeed As Double
                     Dim magfivebutton, laserfivebutton As Boolean
-                    Dim ssjustz As Double
+                    Dim NewSpeed As Double
 
-                    setspeedx = CDbl(Controller.Getfield(True, 20328)) 'Recall Magnetic Factor Speed
-                    setspeedy = CDbl(Controller.Getfield(True, 20329))
-                    setspeedz = CDbl(Controller.Getfield(True, 20330))
-                    setspeeda = CDbl(Controller.Getfield(True, 20331))
-                    setspeedb = CDbl(Controller.Getfield(True, 20332))
-                    setspeedc = CDbl(Controller.Getfield(True, 20333))
-                    setspeedu = CDbl(Controller.Getfield(True, 20334)) 'Recall Laser Factor Speed
-                    setspeedv = CDbl(Controller.Getfield(True, 20335))
-                    setspeedw = CDbl(Controller.Getfield(True, 20336))
-                    setzero = CDbl(Controller.Getfield(True, 20337))
-                    setone = CDbl(Controller.Getfield(True, 20338))
-                    settwo = CDbl(Controller.Getfield(True, 20339))
-                    ssjustz = 0
+                    MagSpeed1 = CDbl(Controller.Getfield(True, 20328)) 'Recall Magnetic Factor Speed
+                    MagSpeed2 = CDbl(Controller.Getfield(True, 20329))
+                    MagSpeed3 = CDbl(Controller.Getfield(True, 20330))
+                    MagSpeed4 = CDbl(Controller.Getfield(True, 20331))
+                    MagSpeed5 = CDbl(Controller.Getfield(True, 20332))
+                    MagSpeed6 = CDbl(Controller.Getfield(True, 20333))
+                    LaserSpeed1 = CDbl(Controller.Getfield(True, 20334)) 'Recall Laser Factor Speed
+                    LaserSpeed2 = CDbl(Controller.Getfield(True, 20335))
+                    LaserSpeed3 = CDbl(Controller.Getfield(True, 20336))
+                    LaserSpeed4 = CDbl(Controller.Getfield(True, 20337))
+                    LaserSpeed5 = CDbl(Controller.Getfield(True, 20338))
+                    LaserSpeed6 = CDbl(Controller.Getfield(True, 20339))
+                    NewSpeed = 0
 
                     magfivebutton = Controller.GetLED(145)
                     laserfivebutton = Controller.GetLED(146)
 
                     If magfivebutton = True Then
-                        ssajustsx = Controller.Getfielddouble(False, 913)
-                        If ssajustsx = setspeedx Then
-                            ssjustz = setspeedy
-                        ElseIf ssajustsx = setspeedy Then
-                            ssjustz = setspeedz
-                        ElseIf ssajustsx = setspeedz Then
-                            ssjustz = setspeeda
-                        ElseIf ssajustsx = setspeeda Then
-                            ssjustz = setspeedb
-                        ElseIf ssajustsx = setspeedb Then
-                            ssjustz = setspeedc
-                        ElseIf ssajustsx = setspeedc Then
-                            ssjustz = setspeedx
+                        CurrentMagSpeed = Controller.Getfielddouble(False, 913)
+                        If CurrentMagSpeed = MagSpeed1 Then
+                            NewSpeed = MagSpeed2
+                        ElseIf CurrentMagSpeed = MagSpeed2 Then
+                            NewSpeed = MagSpeed3
+                        ElseIf CurrentMagSpeed = MagSpeed3 Then
+                            NewSpeed = MagSpeed4
+                        ElseIf CurrentMagSpeed = MagSpeed4 Then
+                            NewSpeed = MagSpeed5
+                        ElseIf CurrentMagSpeed = MagSpeed5 Then
+                            NewSpeed = MagSpeed6
+                        ElseIf CurrentMagSpeed = MagSpeed6 Then
+                            NewSpeed = MagSpeed1
                         Else
-                            ssjustz = setspeedx
+                            NewSpeed = MagSpeed1
                         End If
-                        Controller.Setfield(False, ssjustz, 913)
+                        Controller.Setfield(False, NewSpeed, 913)
                         Controller.Validatefield(False, 913)
                         Exit Try
                     ElseIf laserfivebutton = True Then
-                        ssajustsz = Controller.Getfielddouble(False, 2027) 'Setspeed Current Value 
-                        If ssajustsz = setspeedu Then
-                            ssjustz = setspeedv
-                        ElseIf ssajustsz = setspeedv Then
-                            ssjustz = setspeedw
-                        ElseIf ssajustsz = setspeedw Then
-                            ssjustz = setzero
-                        ElseIf ssajustsz = setzero Then
-                            ssjustz = setone
-                        ElseIf ssajustsz = setone Then
-                            ssjustz = settwo
-                        ElseIf ssajustsz = settwo Then
-                            ssjustz = setspeedu
+                        CurrentLaserSpeed = Controller.Getfielddouble(False, 2027) 'Setspeed Current Value 
+                        If CurrentLaserSpeed = LaserSpeed1 Then
+                            NewSpeed = LaserSpeed2
+                        ElseIf CurrentLaserSpeed = LaserSpeed2 Then
+                            NewSpeed = LaserSpeed3
+                        ElseIf CurrentLaserSpeed = LaserSpeed3 Then
+                            NewSpeed = LaserSpeed4
+                        ElseIf CurrentLaserSpeed = LaserSpeed4 Then
+                            NewSpeed = LaserSpeed5
+                        ElseIf CurrentLaserSpeed = LaserSpeed5 Then
+                            NewSpeed = LaserSpeed6
+                        ElseIf CurrentLaserSpeed = LaserSpeed6 Then
+                            NewSpeed = LaserSpeed1
                         Else
-                            ssjustz = setspeedu
+                            NewSpeed = LaserSpeed1
                         End If
-                        Controller.Setfield(False, ssjustz, 2027)
+                        Controller.Setfield(False, NewSpeed, 2027)
                         Controller.Validatefield(False, 2027)
                         Exit Try
                     End If
@@ -4094,67 +4094,67 @@ Partial Public Class UCCNCplugin
                 Case 10701 '/////////////////////////////////////////////////// Increment Button Down          ////////////////////////////////
 
 
-                    Dim decspeedx, decspeedy, decspeedz, decspeeda, decspeedb, decspeedc, decspeedu, decspeedv, decspeedw As Double
-                    Dim decsetzero, decsetone, decsettwo As Double
-                    Dim ssadjustsx, ssadjustsz As Double
+                    Dim MagSpeed1, MagSpeed2, MagSpeed3, MagSpeed4, MagSpeed5, MagSpeed6, LaserSpeed1, LaserSpeed2, LaserSpeed3 As Double
+                    Dim LaserSpeed4, LaserSpeed5, LaserSpeed6 As Double
+                    Dim CurrentMagSpeed, CurrentLaserSpeed As Double
                     Dim decreasemagfivebutton, decreaselaserfivebutton As Boolean
-                    Dim decssjustz As Double
+                    Dim NewSpeed As Double
 
-                    decspeedx = CDbl(Controller.Getfield(True, 20328)) 'Recall Magnetic Factor Speed
-                    decspeedy = CDbl(Controller.Getfield(True, 20329))
-                    decspeedz = CDbl(Controller.Getfield(True, 20330))
-                    decspeeda = CDbl(Controller.Getfield(True, 20331))
-                    decspeedb = CDbl(Controller.Getfield(True, 20332))
-                    decspeedc = CDbl(Controller.Getfield(True, 20333))
-                    decspeedu = CDbl(Controller.Getfield(True, 20334)) 'Recall Laser Factor Speed
-                    decspeedv = CDbl(Controller.Getfield(True, 20335))
-                    decspeedw = CDbl(Controller.Getfield(True, 20336))
-                    decsetzero = CDbl(Controller.Getfield(True, 20337))
-                    decsetone = CDbl(Controller.Getfield(True, 20338))
-                    decsettwo = CDbl(Controller.Getfield(True, 20339))
-                    decssjustz = 0
+                    MagSpeed1 = CDbl(Controller.Getfield(True, 20328)) 'Recall Magnetic Factor Speed
+                    MagSpeed2 = CDbl(Controller.Getfield(True, 20329))
+                    MagSpeed3 = CDbl(Controller.Getfield(True, 20330))
+                    MagSpeed4 = CDbl(Controller.Getfield(True, 20331))
+                    MagSpeed5 = CDbl(Controller.Getfield(True, 20332))
+                    MagSpeed6 = CDbl(Controller.Getfield(True, 20333))
+                    LaserSpeed1 = CDbl(Controller.Getfield(True, 20334)) 'Recall Laser Factor Speed
+                    LaserSpeed2 = CDbl(Controller.Getfield(True, 20335))
+                    LaserSpeed3 = CDbl(Controller.Getfield(True, 20336))
+                    LaserSpeed4 = CDbl(Controller.Getfield(True, 20337))
+                    LaserSpeed5 = CDbl(Controller.Getfield(True, 20338))
+                    LaserSpeed6 = CDbl(Controller.Getfield(True, 20339))
+                    NewSpeed = 0
 
                     decreasemagfivebutton = Controller.GetLED(145)
                     decreaselaserfivebutton = Controller.GetLED(146)
 
                     If decreasemagfivebutton = True Then
-                        ssadjustsx = Controller.Getfielddouble(False, 913)
-                        If ssadjustsx = decspeedc Then
-                            decssjustz = decspeedb
-                        ElseIf ssadjustsx = decspeedb Then
-                            decssjustz = decspeeda
-                        ElseIf ssadjustsx = decspeeda Then
-                            decssjustz = decspeedz
-                        ElseIf ssadjustsx = decspeedz Then
-                            decssjustz = decspeedy
-                        ElseIf ssadjustsx = decspeedy Then
-                            decssjustz = decspeedx
-                        ElseIf ssadjustsx = decspeedx Then
-                            decssjustz = decspeedc
+                        CurrentMagSpeed = Controller.Getfielddouble(False, 913)
+                        If CurrentMagSpeed = MagSpeed6 Then
+                            NewSpeed = MagSpeed5
+                        ElseIf CurrentMagSpeed = MagSpeed5 Then
+                            NewSpeed = MagSpeed4
+                        ElseIf CurrentMagSpeed = MagSpeed4 Then
+                            NewSpeed = MagSpeed3
+                        ElseIf CurrentMagSpeed = MagSpeed3 Then
+                            NewSpeed = MagSpeed2
+                        ElseIf CurrentMagSpeed = MagSpeed2 Then
+                            NewSpeed = MagSpeed1
+                        ElseIf CurrentMagSpeed = MagSpeed1 Then
+                            NewSpeed = MagSpeed6
                         Else
-                            decssjustz = decspeedx
+                            NewSpeed = MagSpeed1
                         End If
-                        Controller.Setfield(False, decssjustz, 913)
+                        Controller.Setfield(False, NewSpeed, 913)
                         Controller.Validatefield(False, 913)
                         Exit Try
                     ElseIf decreaselaserfivebutton = True Then
-                        ssadjustsz = Controller.Getfielddouble(False, 2027)
-                        If ssadjustsz = decsettwo Then
-                            decssjustz = decsetone
-                        ElseIf ssadjustsz = decsetone Then
-                            decssjustz = decsetzero
-                        ElseIf ssadjustsz = decsetzero Then
-                            decssjustz = decspeedw
-                        ElseIf ssadjustsz = decspeedw Then
-                            decssjustz = decspeedv
-                        ElseIf ssadjustsz = decspeedv Then
-                            decssjustz = decspeedu
-                        ElseIf ssadjustsz = decspeedu Then
-                            decssjustz = decsettwo
+                        CurrentLaserSpeed = Controller.Getfielddouble(False, 2027)
+                        If CurrentLaserSpeed = LaserSpeed6 Then
+                            NewSpeed = LaserSpeed5
+                        ElseIf CurrentLaserSpeed = LaserSpeed5 Then
+                            NewSpeed = LaserSpeed4
+                        ElseIf CurrentLaserSpeed = LaserSpeed4 Then
+                            NewSpeed = LaserSpeed3
+                        ElseIf CurrentLaserSpeed = LaserSpeed3 Then
+                            NewSpeed = LaserSpeed2
+                        ElseIf CurrentLaserSpeed = LaserSpeed2 Then
+                            NewSpeed = LaserSpeed1
+                        ElseIf CurrentLaserSpeed = LaserSpeed1 Then
+                            NewSpeed = LaserSpeed6
                         Else
-                            decssjustz = decspeedu
+                            NewSpeed = LaserSpeed1
                         End If
-                        Controller.Setfield(False, decssjustz, 2027)
+                        Controller.Setfield(False, NewSpeed, 2027)
                         Controller.Validatefield(False, 2027)
                         Exit Try
                     End If
@@ -4452,77 +4452,77 @@ Partial Public Class UCCNCplugin
                     Controller.Setfield(True, ProbeNewZLen, 228)
                     Controller.Validatefield(True, 228)
                     If AllOffsets = True Then
-                        If probeconfig1 = True Then
-                            probevalue = Controller.Getfielddouble(True, 135) 'Copy the value to the other probe configurations
-                            Controller.Setfield(True, probevalue, 141)
+                        If Offset1Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 135) 'Copy the active work offset's Z to the other work offsets
+                            Controller.Setfield(True, ActiveZOffset, 141)
                             Controller.Validatefield(True, 141)
-                            Controller.Setfield(True, probevalue, 147)
+                            Controller.Setfield(True, ActiveZOffset, 147)
                             Controller.Validatefield(True, 147)
-                            Controller.Setfield(True, probevalue, 153)
+                            Controller.Setfield(True, ActiveZOffset, 153)
                             Controller.Validatefield(True, 153)
-                            Controller.Setfield(True, probevalue, 159)
+                            Controller.Setfield(True, ActiveZOffset, 159)
                             Controller.Validatefield(True, 159)
-                            Controller.Setfield(True, probevalue, 165)
+                            Controller.Setfield(True, ActiveZOffset, 165)
                             Controller.Validatefield(True, 165)
-                        ElseIf probeconfig2 = True Then
-                            probevalue = Controller.Getfielddouble(True, 141)
-                            Controller.Setfield(True, probevalue, 135)
+                        ElseIf Offset2Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 141)
+                            Controller.Setfield(True, ActiveZOffset, 135)
                             Controller.Validatefield(True, 135)
-                            Controller.Setfield(True, probevalue, 147)
+                            Controller.Setfield(True, ActiveZOffset, 147)
                             Controller.Validatefield(True, 147)
-                            Controller.Setfield(True, probevalue, 153)
+                            Controller.Setfield(True, ActiveZOffset, 153)
                             Controller.Validatefield(True, 153)
-                            Controller.Setfield(True, probevalue, 159)
+                            Controller.Setfield(True, ActiveZOffset, 159)
                             Controller.Validatefield(True, 159)
-                            Controller.Setfield(True, probevalue, 165)
+                            Controller.Setfield(True, ActiveZOffset, 165)
                             Controller.Validatefield(True, 165)
-                        ElseIf probeconfig3 = True Then
-                            probevalue = Controller.Getfielddouble(True, 147)
-                            Controller.Setfield(True, probevalue, 135)
+                        ElseIf Offset3Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 147)
+                            Controller.Setfield(True, ActiveZOffset, 135)
                             Controller.Validatefield(True, 135)
-                            Controller.Setfield(True, probevalue, 141)
+                            Controller.Setfield(True, ActiveZOffset, 141)
                             Controller.Validatefield(True, 141)
-                            Controller.Setfield(True, probevalue, 153)
+                            Controller.Setfield(True, ActiveZOffset, 153)
                             Controller.Validatefield(True, 153)
-                            Controller.Setfield(True, probevalue, 159)
+                            Controller.Setfield(True, ActiveZOffset, 159)
                             Controller.Validatefield(True, 159)
-                            Controller.Setfield(True, probevalue, 165)
+                            Controller.Setfield(True, ActiveZOffset, 165)
                             Controller.Validatefield(True, 165)
-                        ElseIf probeconfig4 = True Then
-                            probevalue = Controller.Getfielddouble(True, 153)
-                            Controller.Setfield(True, probevalue, 135)
+                        ElseIf Offset4Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 153)
+                            Controller.Setfield(True, ActiveZOffset, 135)
                             Controller.Validatefield(True, 135)
-                            Controller.Setfield(True, probevalue, 141)
+                            Controller.Setfield(True, ActiveZOffset, 141)
                             Controller.Validatefield(True, 141)
-                            Controller.Setfield(True, probevalue, 147)
+                            Controller.Setfield(True, ActiveZOffset, 147)
                             Controller.Validatefield(True, 147)
-                            Controller.Setfield(True, probevalue, 159)
+                            Controller.Setfield(True, ActiveZOffset, 159)
                             Controller.Validatefield(True, 159)
-                            Controller.Setfield(True, probevalue, 165)
+                            Controller.Setfield(True, ActiveZOffset, 165)
                             Controller.Validatefield(True, 165)
-                        ElseIf probeconfig5 = True Then
-                            probevalue = Controller.Getfielddouble(True, 159)
-                            Controller.Setfield(True, probevalue, 135)
+                        ElseIf Offset5Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 159)
+                            Controller.Setfield(True, ActiveZOffset, 135)
                             Controller.Validatefield(True, 135)
-                            Controller.Setfield(True, probevalue, 141)
+                            Controller.Setfield(True, ActiveZOffset, 141)
                             Controller.Validatefield(True, 141)
-                            Controller.Setfield(True, probevalue, 147)
+                            Controller.Setfield(True, ActiveZOffset, 147)
                             Controller.Validatefield(True, 147)
-                            Controller.Setfield(True, probevalue, 153)
+                            Controller.Setfield(True, ActiveZOffset, 153)
                             Controller.Validatefield(True, 153)
-                            Controller.Setfield(True, probevalue, 165)
+                            Controller.Setfield(True, ActiveZOffset, 165)
                             Controller.Validatefield(True, 165)
-                        ElseIf probeconfig6 = True Then
-                            probevalue = Controller.Getfielddouble(True, 165)
-                            Controller.Setfield(True, probevalue, 135)
+                        ElseIf Offset6Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 165)
+                            Controller.Setfield(True, ActiveZOffset, 135)
                             Controller.Validatefield(True, 135)
-                            Controller.Setfield(True, probevalue, 141)
+                            Controller.Setfield(True, ActiveZOffset, 141)
                             Controller.Validatefield(True, 141)
-                            Controller.Setfield(True, probevalue, 147)
+                            Controller.Setfield(True, ActiveZOffset, 147)
                             Controller.Validatefield(True, 147)
-                            Controller.Setfield(True, probevalue, 153)
+                            Controller.Setfield(True, ActiveZOffset, 153)
                             Controller.Validatefield(True, 153)
-                            Controller.Setfield(True, probevalue, 159)
+                            Controller.Setfield(True, ActiveZOffset, 159)
                             Controller.Validatefield(True, 159)
                         End If
                     End If
@@ -4946,77 +4946,77 @@ Partial Public Class UCCNCplugin
                     Controller.Setfield(True, ProbeNewZLen, 228)
                     Controller.Validatefield(True, 228)
                     If AllOffsets = True Then
-                        If probeconfig1 = True Then
-                            probevalue = Controller.Getfielddouble(True, 135) 'Copy the value to the other probe configurations
-                            Controller.Setfield(True, probevalue, 141)
+                        If Offset1Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 135) 'Copy the active work offset's Z to the other work offsets
+                            Controller.Setfield(True, ActiveZOffset, 141)
                             Controller.Validatefield(True, 141)
-                            Controller.Setfield(True, probevalue, 147)
+                            Controller.Setfield(True, ActiveZOffset, 147)
                             Controller.Validatefield(True, 147)
-                            Controller.Setfield(True, probevalue, 153)
+                            Controller.Setfield(True, ActiveZOffset, 153)
                             Controller.Validatefield(True, 153)
-                            Controller.Setfield(True, probevalue, 159)
+                            Controller.Setfield(True, ActiveZOffset, 159)
                             Controller.Validatefield(True, 159)
-                            Controller.Setfield(True, probevalue, 165)
+                            Controller.Setfield(True, ActiveZOffset, 165)
                             Controller.Validatefield(True, 165)
-                        ElseIf probeconfig2 = True Then
-                            probevalue = Controller.Getfielddouble(True, 141)
-                            Controller.Setfield(True, probevalue, 135)
+                        ElseIf Offset2Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 141)
+                            Controller.Setfield(True, ActiveZOffset, 135)
                             Controller.Validatefield(True, 135)
-                            Controller.Setfield(True, probevalue, 147)
+                            Controller.Setfield(True, ActiveZOffset, 147)
                             Controller.Validatefield(True, 147)
-                            Controller.Setfield(True, probevalue, 153)
+                            Controller.Setfield(True, ActiveZOffset, 153)
                             Controller.Validatefield(True, 153)
-                            Controller.Setfield(True, probevalue, 159)
+                            Controller.Setfield(True, ActiveZOffset, 159)
                             Controller.Validatefield(True, 159)
-                            Controller.Setfield(True, probevalue, 165)
+                            Controller.Setfield(True, ActiveZOffset, 165)
                             Controller.Validatefield(True, 165)
-                        ElseIf probeconfig3 = True Then
-                            probevalue = Controller.Getfielddouble(True, 147)
-                            Controller.Setfield(True, probevalue, 135)
+                        ElseIf Offset3Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 147)
+                            Controller.Setfield(True, ActiveZOffset, 135)
                             Controller.Validatefield(True, 135)
-                            Controller.Setfield(True, probevalue, 141)
+                            Controller.Setfield(True, ActiveZOffset, 141)
                             Controller.Validatefield(True, 141)
-                            Controller.Setfield(True, probevalue, 153)
+                            Controller.Setfield(True, ActiveZOffset, 153)
                             Controller.Validatefield(True, 153)
-                            Controller.Setfield(True, probevalue, 159)
+                            Controller.Setfield(True, ActiveZOffset, 159)
                             Controller.Validatefield(True, 159)
-                            Controller.Setfield(True, probevalue, 165)
+                            Controller.Setfield(True, ActiveZOffset, 165)
                             Controller.Validatefield(True, 165)
-                        ElseIf probeconfig4 = True Then
-                            probevalue = Controller.Getfielddouble(True, 153)
-                            Controller.Setfield(True, probevalue, 135)
+                        ElseIf Offset4Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 153)
+                            Controller.Setfield(True, ActiveZOffset, 135)
                             Controller.Validatefield(True, 135)
-                            Controller.Setfield(True, probevalue, 141)
+                            Controller.Setfield(True, ActiveZOffset, 141)
                             Controller.Validatefield(True, 141)
-                            Controller.Setfield(True, probevalue, 147)
+                            Controller.Setfield(True, ActiveZOffset, 147)
                             Controller.Validatefield(True, 147)
-                            Controller.Setfield(True, probevalue, 159)
+                            Controller.Setfield(True, ActiveZOffset, 159)
                             Controller.Validatefield(True, 159)
-                            Controller.Setfield(True, probevalue, 165)
+                            Controller.Setfield(True, ActiveZOffset, 165)
                             Controller.Validatefield(True, 165)
-                        ElseIf probeconfig5 = True Then
-                            probevalue = Controller.Getfielddouble(True, 159)
-                            Controller.Setfield(True, probevalue, 135)
+                        ElseIf Offset5Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 159)
+                            Controller.Setfield(True, ActiveZOffset, 135)
                             Controller.Validatefield(True, 135)
-                            Controller.Setfield(True, probevalue, 141)
+                            Controller.Setfield(True, ActiveZOffset, 141)
                             Controller.Validatefield(True, 141)
-                            Controller.Setfield(True, probevalue, 147)
+                            Controller.Setfield(True, ActiveZOffset, 147)
                             Controller.Validatefield(True, 147)
-                            Controller.Setfield(True, probevalue, 153)
+                            Controller.Setfield(True, ActiveZOffset, 153)
                             Controller.Validatefield(True, 153)
-                            Controller.Setfield(True, probevalue, 165)
+                            Controller.Setfield(True, ActiveZOffset, 165)
                             Controller.Validatefield(True, 165)
-                        ElseIf probeconfig6 = True Then
-                            probevalue = Controller.Getfielddouble(True, 165)
-                            Controller.Setfield(True, probevalue, 135)
+                        ElseIf Offset6Active = True Then
+                            ActiveZOffset = Controller.Getfielddouble(True, 165)
+                            Controller.Setfield(True, ActiveZOffset, 135)
                             Controller.Validatefield(True, 135)
-                            Controller.Setfield(True, probevalue, 141)
+                            Controller.Setfield(True, ActiveZOffset, 141)
                             Controller.Validatefield(True, 141)
-                            Controller.Setfield(True, probevalue, 147)
+                            Controller.Setfield(True, ActiveZOffset, 147)
                             Controller.Validatefield(True, 147)
-                            Controller.Setfield(True, probevalue, 153)
+                            Controller.Setfield(True, ActiveZOffset, 153)
                             Controller.Validatefield(True, 153)
-                            Controller.Setfield(True, probevalue, 159)
+                            Controller.Setfield(True, ActiveZOffset, 159)
                             Controller.Validatefield(True, 159)
                         End If
                     End If
