@@ -211,7 +211,7 @@ Partial Public Class UCCNCplugin
     ''' </summary>
     Public Sub Probe_Data_Check()
         ' Edge Distance is only required when checkbox 20731 is checked.
-        If Controller.Getcheckboxstate(True, 20731) AndAlso EdgeLength = 0.0# Then
+        If Controller.Getcheckboxstate(True, 20731) AndAlso EdgeLength = 0 Then
             MessageBox.Show("Edge Distance = 0." + Environment.NewLine + "Enter a valid distance value and try again.", "User Input Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Controller.AddStatusmessage("Error - Edge Distance = 0.")
             ProbeDataFlag = True
@@ -265,7 +265,7 @@ Partial Public Class UCCNCplugin
         Controller.AddStatusmessage("Probing Failed")
         ' Restores the saved feed, for example CurrentFeed = 500 gives "F500".
         gcodestr = "F" & CurrentFeed
-        Call MyProcThread()
+        MyProcThread()
         ' Stopflag is reported once and then cleared, so the next probing run does not see a stale
         ' stop.
         If Stopflag Then
@@ -275,15 +275,15 @@ Partial Public Class UCCNCplugin
         ' Only G1 is re-issued. Any other saved motion mode is left as probing set it.
         If OrigMotionMode = 1 Then
             gcodestr = "G" & OrigMotionMode
-            Call MyProcThread()
+            MyProcThread()
         End If
         If OrigDistMode = 91 Then
             gcodestr = "G91"
-            Call MyProcThread()
+            MyProcThread()
         End If
         ' Scaling is restored only when at least one saved axis scale differs from 1.
         If OrigXScale <> 1 Or OrigYScale <> 1 Or OrigZScale <> 1 Then
-            Call RestoreScale()
+            RestoreScale()
         End If
         Controller.Wait(250)
     End Sub
@@ -334,10 +334,10 @@ Partial Public Class UCCNCplugin
         If AirYN Then
             If AirM7 Then
                 gcodestr = "M7"
-                Call MyProcThread()
+                MyProcThread()
             ElseIf AirM8 Then
                 gcodestr = "M8"
-                Call MyProcThread()
+                MyProcThread()
             ElseIf AirOut Then
                 ' With an active-low output, clearing the pin turns the air on.
                 If AirActLow Then
@@ -358,7 +358,7 @@ Partial Public Class UCCNCplugin
             ' M9 switches off both M7 and M8 coolant, so one command covers either choice.
             If AirM7 Or AirM8 Then
                 gcodestr = "M9"
-                Call MyProcThread()
+                MyProcThread()
             ElseIf AirOut Then
                 ' Mirrors AirBlast: an active-low output is set to turn the air off.
                 If AirActLow Then

@@ -14,7 +14,7 @@ Partial Public Class UCCNCplugin
             If Controller.GetLED(700) Then
                 ' Cancel returns before anything is changed.
                 Dim dr = MessageBox.Show("Tool Setter is currently calibrated to Z zero." & Environment.NewLine & "Running Auto Zero routine will require re-calibration. " & Environment.NewLine & "Press OK to continue, or Cancel to abort Auto Zero.", "Material Offset < 0", MessageBoxButtons.OKCancel, MessageBoxIcon.Stop)
-                If Not dr = DialogResult.OK Then
+                If dr <> DialogResult.OK Then
                     Controller.AddStatusmessage("Auto Zero canceled by user")
                     Exit Sub
                 Else

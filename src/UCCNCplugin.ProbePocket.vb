@@ -31,16 +31,16 @@ Partial Public Class UCCNCplugin
         End If
         ' Only the touch feeds are scaled by feedfactor. ProbeXYFeed, used for moves between
         ' walls, is applied as set.
-        If feedfactor <> 1.0# Then
+        If feedfactor <> 1 Then
             ProbeFeed *= feedfactor
             SlowFeed *= feedfactor
         End If
         ' Scaling is reset before any motion whenever an axis scale differs from 1. RestoreScale
         ' puts it back on each stop exit and at the end.
-        If OrigXScale <> 1.0# Or OrigYScale <> 1.0# Or OrigZScale <> 1.0# Then ResetScale()
-        If ProbeDelay > 0.0# Then
+        If OrigXScale <> 1 Or OrigYScale <> 1 Or OrigZScale <> 1 Then ResetScale()
+        If ProbeDelay > 0 Then
             ' ProbeDelay is in seconds, so 0.5 gives a 500 ms wait.
-            Controller.Wait(CInt(ProbeDelay * 1000.0#))
+            Controller.Wait(CInt(ProbeDelay * 1000))
         End If
         'Set Absolute Mode
         If OrigDistMode = 91 Then
@@ -74,7 +74,7 @@ Partial Public Class UCCNCplugin
             Exit Sub
         End If
         If ProbeFinished = 1 Then
-            Call ProbeFail()
+            ProbeFail()
             Exit Sub
         End If
         XNew = Controller.Getvar(5061)
@@ -126,7 +126,7 @@ Partial Public Class UCCNCplugin
                 Exit Sub
             End If
             If ProbeFinished = 1 Then
-                Call ProbeFail()
+                ProbeFail()
                 Exit Sub
             End If
             XNew = Controller.Getvar(5061)
@@ -188,7 +188,7 @@ Partial Public Class UCCNCplugin
             Exit Sub
         End If
         If ProbeFinished = 1 Then
-            Call ProbeFail()
+            ProbeFail()
             Exit Sub
         End If
         XNew = Controller.Getvar(5061)
@@ -233,7 +233,7 @@ Partial Public Class UCCNCplugin
                 Exit Sub
             End If
             If ProbeFinished = 1 Then
-                Call ProbeFail()
+                ProbeFail()
                 Exit Sub
             End If
             XNew = Controller.Getvar(5061)
@@ -294,7 +294,7 @@ Partial Public Class UCCNCplugin
         End If
         ProbeFinished = CInt(Controller.Getvar(5060))
         If ProbeFinished = 1 Then
-            Call ProbeFail()
+            ProbeFail()
             Exit Sub
         End If
         ' Variable 5062 holds the Y touch position.
@@ -338,7 +338,7 @@ Partial Public Class UCCNCplugin
                 Exit Sub
             End If
             If ProbeFinished = 1 Then
-                Call ProbeFail()
+                ProbeFail()
                 Exit Sub
             End If
             YNew = Controller.Getvar(5062)
@@ -398,7 +398,7 @@ Partial Public Class UCCNCplugin
         End If
         ProbeFinished = CInt(Controller.Getvar(5060))
         If ProbeFinished = 1 Then
-            Call ProbeFail()
+            ProbeFail()
             Exit Sub
         End If
         YNew = Controller.Getvar(5062)
@@ -441,7 +441,7 @@ Partial Public Class UCCNCplugin
                 Exit Sub
             End If
             If ProbeFinished = 1 Then
-                Call ProbeFail()
+                ProbeFail()
                 Exit Sub
             End If
             YNew = Controller.Getvar(5062)

@@ -32,7 +32,7 @@ Partial Public Class UCCNCplugin
         End If
         ' Only the two touch feeds are scaled. ProbeXYFeed, used for the positioning moves, is
         ' not.
-        If Not feedfactor = 1 Then
+        If feedfactor <> 1 Then
             ProbeFeed = ProbeFeed * feedfactor
             SlowFeed = SlowFeed * feedfactor
         End If
@@ -323,7 +323,7 @@ Partial Public Class UCCNCplugin
             Controller.AddStatusmessage("Probing aborted - Probe input active")
             Exit Sub
         End If
-        If Not feedfactor = 1 Then
+        If feedfactor <> 1 Then
             ProbeFeed = ProbeFeed * feedfactor
             SlowFeed = SlowFeed * feedfactor
         End If

@@ -83,7 +83,7 @@ Partial Public Class UCCNCplugin
         End If
 
         'Clear external scale settings if Active
-        If Not (OrigXScale = 1.0) Or Not (OrigYScale = 1.0) Or Not (OrigZScale = 1.0) Then
+        If OrigXScale <> 1 Or OrigYScale <> 1 Or OrigZScale <> 1 Then
             ' Nothing above this line changes the scale, which is why the earlier exits do not
             ' call RestoreScale. Every stop exit after this point does call it.
             ResetScale()

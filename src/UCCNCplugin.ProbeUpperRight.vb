@@ -11,15 +11,15 @@ Partial Public Class UCCNCplugin
         Probe_Data()
         If TripleEdge Then
             If Controller.GetLED(700) Then
-                Dim D As DialogResult = MessageBox.Show("Tool Setter is currently calibrated to Z zero." + Environment.NewLine + "Running Auto Zero routine will require re-calibration. " + Environment.newline +"Press OK to continue, or Cancel to abort Auto Zero.", "Material Offset < 0", MessageBoxButtons.OKCancel, MessageBoxIcon.Error)
+                Dim D As DialogResult = MessageBox.Show("Tool Setter is currently calibrated to Z zero." + Environment.NewLine + "Running Auto Zero routine will require re-calibration. " + Environment.NewLine +"Press OK to continue, or Cancel to abort Auto Zero.", "Material Offset < 0", MessageBoxButtons.OKCancel, MessageBoxIcon.Error)
                 If D <> DialogResult.OK Then
-                    Controller.Addstatusmessage("Auto Zero canceled by user")
-                    Exit sub
+                    Controller.AddStatusmessage("Auto Zero canceled by user")
+                    Exit Sub
                 Else
-                    Controller.SetLED(false,700)
-                    Controller.Setcheckboxstate(True,false,20700)
-                    Controller.Setfield(true,0.0,20327)
-                    Controller.Addstatusmessage("Tool Setter Calibration reset")
+                    Controller.SetLED(False,700)
+                    Controller.Setcheckboxstate(True,False,20700)
+                    Controller.Setfield(True,0.0,20327)
+                    Controller.AddStatusmessage("Tool Setter Calibration reset")
                 End If
             End If 
         End If
@@ -43,7 +43,7 @@ Partial Public Class UCCNCplugin
         ProbeActive = Controller.GetLED(37)
         If ProbeActive Then
             MessageBox.Show("Probe Input is currently active" + Environment.NewLine + "Check connections or and try again.", "Active Probe Input", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Controller.Addstatusmessage("Probing aborted - Probe input active")
+            Controller.AddStatusmessage("Probing aborted - Probe input active")
             Exit Sub
         End If
         ' Scales the fields themselves, not copies. ProbeXYFeed and ProbeZFeed are not scaled. For
@@ -63,23 +63,21 @@ Partial Public Class UCCNCplugin
         End If
         ' Probing targets are absolute, so G90 is forced only when the original mode was G91. The
         ' matching block at the end puts G91 back.
-        If Not OrigDistMode = 91 Then
-            GoTo SkipSetG90
+        If OrigDistMode = 91 Then
+            gcodestr = "G90"
+            MyProcThread()
         End If
-        Gcodestr = "G90"
-        MyProcThread()
-SkipSetG90:
         AirBlast()
         ' The G31 target lies ProbeDist beyond the current Y, which bounds how far the probe
         ' travels if nothing is touched.
-        YNew = Controller.Getfielddouble(true,227) - ProbeDist
+        YNew = Controller.Getfielddouble(True,227) - ProbeDist
         gcodestr = "G31 Y" & YNew & " F" & ProbeFeed
         MyProcThread()
         ' Short pause after the probe move, before the probe result variables are read.
         Controller.Wait(150)
         AirBlastOff()
         If Stopflag Then
-            Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+            Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
             RestoreScale()
             Stopflag = False
             Exit Sub
@@ -102,7 +100,7 @@ SkipSetG90:
         gcodestr = "G1 Y" & YNew & " F" & ProbeFeed
         MyProcThread()
         If Stopflag Then
-            Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+            Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
             RestoreScale()
             Stopflag = False
             Exit Sub
@@ -113,14 +111,14 @@ SkipSetG90:
         YNew = YNew + ProbeRetract
         ' Checkbox 20735 replaces rapid G0 moves with G1 at the configured feed. Every positioning
         ' move below follows the same rule.
-        If Controller.Getcheckboxstate(true,20735) Then
+        If Controller.Getcheckboxstate(True,20735) Then
             gcodestr = "G1 Y" & YNew & " F" & ProbeXYFeed
         Else
             gcodestr = "G0 Y" & YNew
         End If
         MyProcThread()
         If Stopflag Then
-            Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+            Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
             RestoreScale()
             Stopflag = False
             Exit Sub
@@ -136,7 +134,7 @@ SkipSetG90:
             ProbeFinished = CInt(Controller.Getvar(5060))
             AirBlastOff()
             If Stopflag Then
-                Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                 RestoreScale()
                 Stopflag = False
                 Exit Sub
@@ -152,21 +150,21 @@ SkipSetG90:
             gcodestr = "G1 Y" & YNew & " F" & ProbeFeed
             MyProcThread()
             If Stopflag Then
-                Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                 RestoreScale()
                 Stopflag = False
                 Exit Sub
             End If
             Y1Pos = YNew - ProbeD / 2
             YNew = YNew + ProbeRetract
-            If Controller.Getcheckboxstate(true,20735) Then
+            If Controller.Getcheckboxstate(True,20735) Then
                 gcodestr = "G1 Y" & YNew & " F" & ProbeXYFeed
             Else
                 gcodestr = "G0 Y" & YNew
             End If
             MyProcThread()
             If Stopflag Then
-                Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                 RestoreScale()
                 Stopflag = False
                 Exit Sub
@@ -174,58 +172,58 @@ SkipSetG90:
         End If
         ' Stored as text with six decimals, then validated so the controller applies the new
         ' offset.
-        Controller.Setfieldtext(true,(Y1Pos - YOffset).ToString("0.000000"), 20361)
-        Controller.Validatefield(true, 20361)
+        Controller.Setfieldtext(True,(Y1Pos - YOffset).ToString("0.000000"), 20361)
+        Controller.Validatefield(True, 20361)
         If ZeroCenter Then
             ' With ZeroCenter, the current Y field is rewritten so the probed edge reads zero less
             ' YOffset. The probe sits ProbeRetract past the contact, which is ProbeD/2 past the
             ' edge. For example, ProbeD 3, ProbeRetract 2 and both offsets 0 give 3.5.
             YNew = ProbeD / 2 + ProbeRetract + ProbeXYOffset - YOffset
-            Controller.Setfield(true, YNew, 227)
-            Controller.Validatefield(true, 227)
+            Controller.Setfield(True, YNew, 227)
+            Controller.Validatefield(True, 227)
         End If
         ' Clears the corner in X before Y is lowered past the top edge, so the stylus does not hit
         ' the workpiece.
-        XNew = Controller.Getfielddouble(true,226) + CornerDist
-        If Controller.Getcheckboxstate(true,20735) Then
+        XNew = Controller.Getfielddouble(True,226) + CornerDist
+        If Controller.Getcheckboxstate(True,20735) Then
             gcodestr = "G1 X" & XNew & " F" & ProbeXYFeed
         Else
             gcodestr = "G0 X" & XNew
         End If
         MyProcThread()
         If Stopflag Then
-            Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+            Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
             RestoreScale()
             Stopflag = False
             Exit Sub
         End If
         ' Reads field 227 after it may have been rewritten above. The move drops Y by CornerDist
         ' plus ProbeRetract so the X probe meets the right-hand edge below the corner.
-        ynew = Controller.Getfielddouble(true,227) - cornerdist - probeRetract
-        If Controller.Getcheckboxstate(true,20735) Then
+        YNew = Controller.Getfielddouble(True,227) - CornerDist - ProbeRetract
+        If Controller.Getcheckboxstate(True,20735) Then
             gcodestr = "G1 Y" & YNew & " F" & ProbeXYFeed
         Else
             gcodestr = "G0 Y" & YNew
         End If
         MyProcThread() 
         If Stopflag Then
-            Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+            Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
             RestoreScale()
             Stopflag = False
             Exit Sub
         End If
         AirBlast()
-        XNew = Controller.Getfielddouble(true,226) - ProbeDist
+        XNew = Controller.Getfielddouble(True,226) - ProbeDist
         gcodestr = "G31 X" & XNew & " F" & ProbeFeed
         MyProcThread()
         Controller.Wait(150)
         ProbeFinished = CInt(Controller.Getvar(5060))
         AirBlastOff()
         If Stopflag Then
-            Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+            Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
             RestoreScale()
             Stopflag = False
-            Exit sub
+            Exit Sub
         End If
         If ProbeFinished = 1 Then
             ProbeFail()
@@ -238,21 +236,21 @@ SkipSetG90:
         gcodestr = "G1 X" & XNew & " F" & ProbeFeed
         MyProcThread()
         If Stopflag Then
-            Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+            Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
             RestoreScale()
             Stopflag = False
             Exit Sub
         End If
         X1Pos = XNew - ProbeD / 2
         XNew = XNew + ProbeRetract
-        If Controller.Getcheckboxstate(true,20735) Then
+        If Controller.Getcheckboxstate(True,20735) Then
             gcodestr = "G1 X" & XNew & " F" & ProbeXYFeed
         Else
             gcodestr = "G0 X" & XNew
         End If
         MyProcThread()
         If Stopflag Then
-            Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+            Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
             RestoreScale()
             Stopflag = False
             Exit Sub
@@ -266,7 +264,7 @@ SkipSetG90:
             ProbeFinished = CInt(Controller.Getvar(5060))
             AirBlastOff()
             If Stopflag Then
-                Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                 RestoreScale()
                 Stopflag = False
                 Exit Sub
@@ -282,42 +280,42 @@ SkipSetG90:
             gcodestr = "G1 X" & XNew & " F" & ProbeFeed
             MyProcThread()
             If Stopflag Then
-                Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                 RestoreScale()
                 Stopflag = False
                 Exit Sub
             End If
             X1Pos = XNew - ProbeD / 2
             XNew = XNew + ProbeRetract
-            If Controller.Getcheckboxstate(true,20735) Then
+            If Controller.Getcheckboxstate(True,20735) Then
                 gcodestr = "G1 X" & XNew & " F" & ProbeXYFeed
             Else
                 gcodestr = "G0 X" & XNew
             End If
             MyProcThread()
             If Stopflag Then
-                Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                 RestoreScale()
                 Stopflag = False
                 Exit Sub
             End If
         End If
-        Controller.Setfieldtext(true,(X1Pos - XOffset).ToString("0.000000"), 20360)
-        Controller.Validatefield(true, 20360)
+        Controller.Setfieldtext(True,(X1Pos - XOffset).ToString("0.000000"), 20360)
+        Controller.Validatefield(True, 20360)
         If ZeroCenter Then
-            Controller.Setfield(true,ProbeD / 2 + ProbeRetract + ProbeXYOffset - XOffset, 226)
-            Controller.Validatefield(true, 226)
+            Controller.Setfield(True,ProbeD / 2 + ProbeRetract + ProbeXYOffset - XOffset, 226)
+            Controller.Validatefield(True, 226)
         End If
         If TripleEdge Then
             ZNew = Controller.Getfielddouble(True, 228) + ZLift
-            If Controller.Getcheckboxstate(true,20735) Then
+            If Controller.Getcheckboxstate(True,20735) Then
                 gcodestr = "G1 Z" & ZNew & " F" & ProbeZFeed
             Else
                 gcodestr = "G0 Z" & ZNew
             End If
             MyProcThread()  
             If Stopflag Then
-                Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                 RestoreScale()
                 Stopflag = False
                 Exit Sub
@@ -326,27 +324,27 @@ SkipSetG90:
             ' puts the probe inside the corner, e.g. X-10 Y-10 for TripleEdgeXY 10.
             XNew = 0 - TripleEdgeXY
             YNew = 0 - TripleEdgeXY
-            If Controller.Getcheckboxstate(true,20735) Then
+            If Controller.Getcheckboxstate(True,20735) Then
                 gcodestr = "G1 X" & XNew & " Y" & YNew & " F" & ProbeXYFeed
             Else
                 gcodestr = "G0 X" & XNew & " Y" & YNew
             End If
             MyProcThread()
             If Stopflag Then
-                Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                 RestoreScale()
                 Stopflag = False
                 Exit Sub
             End If
             AirBlast()
-            ZNew = Controller.Getfielddouble(true,228) - ProbeDist
+            ZNew = Controller.Getfielddouble(True,228) - ProbeDist
             gcodestr = "G31 Z" & ZNew & " F" & ProbeFeed
             MyProcThread()
             Controller.Wait(150)
             ProbeFinished = CInt(Controller.Getvar(5060))
             AirBlastOff()
             If Stopflag Then
-                Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                 RestoreScale()
                 Stopflag = False
                 Exit Sub
@@ -359,34 +357,34 @@ SkipSetG90:
             gcodestr = "G1 Z" & ZNew & " F" & ProbeFeed
             MyProcThread()
             If Stopflag Then
-                Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                 RestoreScale()
                 Stopflag = False
                 Exit Sub
             End If
             ZNew = ZNew + ProbeRetract
-            If Controller.Getcheckboxstate(true,20735) Then
+            If Controller.Getcheckboxstate(True,20735) Then
                 gcodestr = "G1 Z" & ZNew & " F" & ProbeZFeed
             Else
                 gcodestr = "G0 Z" & ZNew
             End If
             MyProcThread()
             If Stopflag Then
-                Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                 RestoreScale()
                 Stopflag = False
                 Exit Sub
             End If
             If SlowFeed > 0.0 Then
                 AirBlast()
-                ZNew = Controller.Getfielddouble(true,228) - ProbeDist
+                ZNew = Controller.Getfielddouble(True,228) - ProbeDist
                 gcodestr = "G31 Z" & ZNew & " F" & SlowFeed
                 MyProcThread()
                 Controller.Wait(150)
                 ProbeFinished = CInt(Controller.Getvar(5060))
                 AirBlastOff()
                 If Stopflag Then
-                    Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                    Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                     RestoreScale()
                     Stopflag = False
                     Exit Sub
@@ -399,21 +397,21 @@ SkipSetG90:
                 gcodestr = "G1 Z" & ZNew & " F" & ProbeFeed
                 MyProcThread()
                 If Stopflag Then
-                    Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                    Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                     RestoreScale()
                     Stopflag = False
                     Exit Sub
                 End If
                 Z1Pos = ZNew
                 ZNew = ZNew + ProbeRetract
-                If Controller.Getcheckboxstate(true,20735) Then
+                If Controller.Getcheckboxstate(True,20735) Then
                     gcodestr = "G1 Z" & ZNew & " F" & ProbeZFeed
                 Else
                     gcodestr = "G0 Z" & ZNew
                 End If
                 MyProcThread()
                 If Stopflag Then
-                    Controller.Addstatusmessage("Stop Button Pressed - Probing Aborted.")
+                    Controller.AddStatusmessage("Stop Button Pressed - Probing Aborted.")
                     RestoreScale()
                     Stopflag = False
                     Exit Sub
@@ -421,19 +419,17 @@ SkipSetG90:
             End If
             ' The probe now rests ProbeRetract above the surface, so setting Z to that value makes
             ' the surface Z zero. No tip radius is applied in Z.
-            Controller.Setfield(true, ProbeRetract, 228)
-            Controller.Validatefield(true, 228)
+            Controller.Setfield(True, ProbeRetract, 228)
+            Controller.Validatefield(True, 228)
         End If
         RestoreScale()
         ' Restores the feed rate that was active before the probe moves changed the modal F word.
         gcodestr = "F" & CurrentFeed
         MyProcThread()
-        If Not OrigDistMode = 91 Then
-            GoTo SkipSetG91
+        If OrigDistMode = 91 Then
+            gcodestr = "G91"
+            MyProcThread()
         End If
-        gcodestr = "G91"
-        MyProcThread()
-SkipSetG91:
         Stopflag = False
     End Sub
 
