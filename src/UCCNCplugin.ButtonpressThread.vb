@@ -4534,10 +4534,10 @@ Partial Public Class UCCNCplugin
                     End If
                     If ProbeUseSafeZ = False Then
                         If ProbeSafeZ < 0 Then
-                            Dim progress As String = "Z axis is currently at maximum allowable height, and can not retract safely." _
+                            Dim message As String = "Z axis is currently at maximum allowable height, and can not retract safely." _
                             & Environment.NewLine & "Please check Z axis configuration and try again." _
                             & Environment.NewLine & "Macro aborting."
-                            MessageBox.Show(progress, "No Room for Retract!!!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            MessageBox.Show(message, "No Room for Retract!!!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Controller.AddStatusmessage("Probing aborted due to insuffient Z Clearance")
                             gcodestr = "F" & CurrentFeed
                             MyProcThread()
@@ -4554,11 +4554,11 @@ Partial Public Class UCCNCplugin
                             End If
                         End If
                         If ProbeZClrPlane - ProbeNewZLen > ProbeSafeZ Then
-                            Dim progress As String = "Warning !!" _
+                            Dim message As String = "Warning !!" _
                             & Environment.NewLine & "Z Clearance Plane is currently higher than the Z axis Home switch" _
                             & Environment.NewLine & "Press OK to retract safely below the switch," _
                             & Environment.NewLine & "or Cancel to abort Auto Zero routine."
-                            Dim result = MessageBox.Show(progress, "Insufficient Z axis Clearance!", MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
+                            Dim result = MessageBox.Show(message, "Insufficient Z axis Clearance!", MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
                             If result = DialogResult.OK Then
                                 ProbeZClrPlane = ProbeNewZLen + ProbeSafeZ
                             Else
@@ -5027,10 +5027,10 @@ Partial Public Class UCCNCplugin
                         ProbeSafeZ = ProbeZClrPlane - ProbeZPos
                     End If
                     If ProbeSafeZ < 0 Then
-                        Dim progress As String = "Z axis is currently at maximum allowable height, and can not retract safely." _
+                        Dim message As String = "Z axis is currently at maximum allowable height, and can not retract safely." _
                         & Environment.NewLine & "Please check Z axis configuration and try again." _
                         & Environment.NewLine & "Macro aborting."
-                        MessageBox.Show(progress, "No Room for Retract!!!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show(message, "No Room for Retract!!!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Controller.AddStatusmessage("Probing aborted due to insuffient Z Clearance")
                         gcodestr = "F" & CurrentFeed
                         MyProcThread()
@@ -5046,11 +5046,11 @@ Partial Public Class UCCNCplugin
                         End If
                     End If
                     If ProbeZClrPlane - ProbeNewZLen > ProbeSafeZ Then
-                        Dim progress As String = "Warning !!" _
+                        Dim message As String = "Warning !!" _
                         & Environment.NewLine & "Z Clearance Plane is currently higher than the Z axis Home switch" _
                         & Environment.NewLine & "Press OK to retract safely below the switch," _
                         & Environment.NewLine & "or Cancel to abort Auto Zero routine."
-                        Dim result = MessageBox.Show(progress, "Insufficient Z axis Clearance!", MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
+                        Dim result = MessageBox.Show(message, "Insufficient Z axis Clearance!", MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
                         If result = DialogResult.OK Then
                             ProbeZClrPlane = ProbeNewZLen + ProbeSafeZ
                         Else

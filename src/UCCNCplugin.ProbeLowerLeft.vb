@@ -13,8 +13,8 @@ Partial Public Class UCCNCplugin
             'Check for current Z zero on plate at LED #700
             If Controller.GetLED(700) Then
                 ' Cancel returns before anything is changed.
-                Dim dr = MessageBox.Show("Tool Setter is currently calibrated to Z zero." & Environment.NewLine & "Running Auto Zero routine will require re-calibration. " & Environment.NewLine & "Press OK to continue, or Cancel to abort Auto Zero.", "Material Offset < 0", MessageBoxButtons.OKCancel, MessageBoxIcon.Stop)
-                If dr <> DialogResult.OK Then
+                Dim result = MessageBox.Show("Tool Setter is currently calibrated to Z zero." & Environment.NewLine & "Running Auto Zero routine will require re-calibration. " & Environment.NewLine & "Press OK to continue, or Cancel to abort Auto Zero.", "Material Offset < 0", MessageBoxButtons.OKCancel, MessageBoxIcon.Stop)
+                If result <> DialogResult.OK Then
                     Controller.AddStatusmessage("Auto Zero canceled by user")
                     Exit Sub
                 Else

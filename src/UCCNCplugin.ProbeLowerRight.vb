@@ -8,12 +8,12 @@ Partial Public Class UCCNCplugin
         ' warning is shown only when it is selected.
         If TripleEdge = True Then
             If Controller.GetLED(700) = True Then
-                Dim Result As DialogResult = MessageBox.Show("Tool Setter is currently calibrated to Z zero." & Environment.NewLine & _
+                Dim result As DialogResult = MessageBox.Show("Tool Setter is currently calibrated to Z zero." & Environment.NewLine & _
                                                 "Running Auto Zero routine will require re-calibration. " & Environment.NewLine & _
                                                 "Press OK to continue, or Cancel to abort Auto Zero.", _
                                                 "Material Offset < 0", _
                                                 MessageBoxButtons.OKCancel, MessageBoxIcon.Error)
-                If Result <> DialogResult.OK Then
+                If result <> DialogResult.OK Then
                     'Message cancelled, do nothing
                     Controller.AddStatusmessage("Auto Zero canceled by user")
                     Exit Sub

@@ -14,7 +14,7 @@ Partial Public Class UCCNCplugin
         Probe_Data()
         If TripleEdge Then
             If Controller.GetLED(700) Then
-                Dim ZeroResult As System.Windows.Forms.DialogResult = MessageBox.Show("Tool Setter is currently calibrated to Z zero." _
+                Dim result As DialogResult = MessageBox.Show("Tool Setter is currently calibrated to Z zero." _
                     & Environment.NewLine _
                     & "Running Auto Zero routine will require re-calibration. " _
                     & Environment.NewLine _
@@ -23,7 +23,7 @@ Partial Public Class UCCNCplugin
 
                 ' OK clears LED 700, unchecks checkbox 20700 and sets field 20327 to 0 before
                 ' probing starts. Cancel returns before any motion is made.
-                If ZeroResult = DialogResult.OK Then
+                If result = DialogResult.OK Then
                     'Reset Tool Setter Calibration LED and uncheck Tool Setter checkbox.
                     Controller.SetLED(False, 700)
                     Controller.Setcheckboxstate(True, False, 20700)

@@ -11,8 +11,8 @@ Partial Public Class UCCNCplugin
         Probe_Data()
         If TripleEdge Then
             If Controller.GetLED(700) Then
-                Dim D As DialogResult = MessageBox.Show("Tool Setter is currently calibrated to Z zero." + Environment.NewLine + "Running Auto Zero routine will require re-calibration. " + Environment.NewLine +"Press OK to continue, or Cancel to abort Auto Zero.", "Material Offset < 0", MessageBoxButtons.OKCancel, MessageBoxIcon.Error)
-                If D <> DialogResult.OK Then
+                Dim result As DialogResult = MessageBox.Show("Tool Setter is currently calibrated to Z zero." + Environment.NewLine + "Running Auto Zero routine will require re-calibration. " + Environment.NewLine +"Press OK to continue, or Cancel to abort Auto Zero.", "Material Offset < 0", MessageBoxButtons.OKCancel, MessageBoxIcon.Error)
+                If result <> DialogResult.OK Then
                     Controller.AddStatusmessage("Auto Zero canceled by user")
                     Exit Sub
                 Else

@@ -149,9 +149,9 @@ Partial Public Class UCCNCplugin
     ''' </summary>
     Private Sub MyListProc()
 
-        Dim thr1 As New System.Threading.Thread(AddressOf MyListProcThread)
-        thr1.CurrentCulture = System.Threading.Thread.CurrentThread.CurrentCulture
-        thr1.Start()
+        Dim thrMyListProc As New System.Threading.Thread(AddressOf MyListProcThread)
+        thrMyListProc.CurrentCulture = System.Threading.Thread.CurrentThread.CurrentCulture
+        thrMyListProc.Start()
     End Sub
 
     ''' <summary>
