@@ -1,11 +1,11 @@
 Imports Xunit
 
-' One test a job of shared/JOBS.md, numbered as there.
+' One test for each job the plugin does, started as the host starts it.
 Public Class JobTests
     Private Const X As Double = 0, Y As Double = 1, Z As Double = 2
 
     <Fact>
-    Public Sub Job01_Handshake()
+    Public Sub Handshake()
         Dim rig As New TestHost()
         Dim properties = rig.Plugin.Getproperties_event(New Plugininterface.Entry.Pluginproperties())
         Assert.Equal("2022 Screenset", properties.pluginname)
@@ -14,7 +14,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job02_RestoreTheScreenAtStartUp()
+    Public Sub RestoreTheScreenAtStartUp()
         Dim profile As String = "[Checkboxes]" & vbLf & "86=True" & vbLf & "[UserCheckboxes]" & vbLf & "20330=True" & vbLf & "20347=True" & vbLf & "20700=True" & vbLf &
             "20737=True" & vbLf & "20740=True" & vbLf & "20741=True" & vbLf & "[UserTextFields]" & vbLf & "20327=-12.5" & vbLf &
             "20340=100" & vbLf & "20355=1" & vbLf & "20356=5" & vbLf & "20326=7" & vbLf & "[2022_Jog_Speeds]" & vbLf & "913=1"
@@ -34,12 +34,12 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job03_AnswerAHostMessage()
+    Public Sub AnswerAHostMessage()
         Assert.Equal("Return string by Plugintest", TestHost.Started().Plugin.Informplugin_event("hello"))
     End Sub
 
     <Fact>
-    Public Sub Job04_ToggleAnOptionButton()
+    Public Sub ToggleAnOptionButton()
         Dim rig = TestHost.Started()
         rig.Plugin.Buttonpress_event(10308, True)
         Assert.True(TestHost.WaitFor(Function() rig.Host.Getbuttonstate(10308)))
@@ -49,7 +49,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job05_ChooseOneOfAGroup()
+    Public Sub ChooseOneOfAGroup()
         Dim rig = TestHost.Started()
         rig.Press(10301)
         rig.Press(10303)
@@ -62,7 +62,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job06_SafeZOptionAndTouchOffMethod()
+    Public Sub SafeZOptionAndTouchOffMethod()
         Dim rig = TestHost.Started()
         rig.Press(10442)
         Assert.True(rig.Host.Getbuttonstate(10442) AndAlso rig.Host.Getcheckboxstate(True, 376))
@@ -72,7 +72,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job07_ResetAnAxisScale()
+    Public Sub ResetAnAxisScale()
         Dim rig = TestHost.Started()
         rig.Fields(2441, 2.5)
         rig.Press(10668)
@@ -80,7 +80,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job08_SimultaneousScalingAndMirror()
+    Public Sub SimultaneousScalingAndMirror()
         Dim rig = TestHost.Started()
         rig.Press(10699)
         Assert.True(rig.Host.Getbuttonstate(10699) AndAlso rig.Host.Getbuttonstate(10721))
@@ -92,7 +92,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job09_StepTheJogSpeedOrIncrement()
+    Public Sub StepTheJogSpeedOrIncrement()
         Dim rig = TestHost.Started()
         rig.Fields(20328, 0.01, 20329, 0.1, 20330, 1, 20331, 5, 20332, 10, 20333, 50,
                    20334, 100, 20335, 200, 20336, 500, 20337, 1000, 20338, 2000, 20339, 5000, 913, 10, 2027, 5000)
@@ -115,7 +115,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job10_ZeroZ()
+    Public Sub ZeroZ()
         Dim rig = TestHost.Started()
         rig.Fields(228, 7)
         rig.Press(10703)
@@ -133,7 +133,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job11_ToolChange()
+    Public Sub ToolChange()
         Dim rig = TestHost.Started()
         rig.Fields(20326, 3)
         rig.Press(10669)
@@ -142,7 +142,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job12_GoToToolChangePosition()
+    Public Sub GoToToolChangePosition()
         Dim rig = TestHost.Started()
         rig.Fields(20314, 100, 20315, 50, 20316, -10, 20300, -2, 2438, 2)
         rig.Check(20330)
@@ -154,7 +154,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job13_GoToZero()
+    Public Sub GoToZero()
         Dim rig = TestHost.Started()
         rig.Fields(226, 5, 227, 6, 228, 7)
         rig.Press(10676)
@@ -180,7 +180,7 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub Job14_ToolSetterReferenceCalibration()
+    Public Sub ToolSetterReferenceCalibration()
         Dim rig = ZeroingRig()
         Assert.Empty(rig.Press(10671))
         Assert.Equal({"G31 Z-50 F50", "G0 Z-28", "G31 Z-78 F20", "G0 Z-30", "G0 Z10", "G53 G0 X100 Y50",
@@ -191,7 +191,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job15_AutomaticZZero()
+    Public Sub AutomaticZZero()
         Dim rig = ZeroingRig()
         rig.Fields(20313, 1)
         rig.Check(20685, 20678)
@@ -203,7 +203,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job16_SelectAProbingMode()
+    Public Sub SelectAProbingMode()
         Dim rig = TestHost.Started()
         rig.Press(10704)
         rig.Press(10705)
@@ -226,7 +226,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job17_ChooseZeroAndProbeOptions()
+    Public Sub ChooseZeroAndProbeOptions()
         Dim rig = TestHost.Started()
         rig.Press(10712)
         rig.Press(10725)
@@ -242,7 +242,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job18_ProbeAnEdge()
+    Public Sub ProbeAnEdge()
         ' mode, axis, surface, result field, edge
         For Each edge As Double() In {({10704, X, 10, 20360, 11}), ({10705, X, -10, 20360, -11}), ({10706, Y, 10, 20361, 11}), ({10707, Y, -10, 20361, -11})}
             Dim rig = TestHost.Started()
@@ -277,7 +277,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job19_ProbeAnOutsideCorner()
+    Public Sub ProbeAnOutsideCorner()
         ' mode, X surface, Y surface, X edge, Y edge
         For Each corner As Double() In {({10708.0, -5, 10, -4, 11}), ({10709.0, 10, 5, 11, 4}), ({10710.0, 5, -10, 4, -11}), ({10711.0, -10, -5, -11, -4})}
             Dim rig = TestHost.Started()
@@ -310,7 +310,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job20_ProbeABossOrPocket()
+    Public Sub ProbeABossOrPocket()
         ' mode, X surfaces, Y surfaces, width, height, centre X, centre Y
         For Each shape As Double() In {({10712.0, -10, -30, 15, -10, 18, 23, -20, 2.5}), ({10713.0, -10, 10, -5, 5, 22, 12, 0, 0})}
             Dim rig = TestHost.Started()
@@ -323,7 +323,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job21_ProbeABossOrPocketInOneAxis()
+    Public Sub ProbeABossOrPocketInOneAxis()
         ' mode, axis, surfaces, width field, width, centre field, centre
         For Each shape As Double() In {({10715, X, -10, -30, 20362, 18, 20364, -20}), ({10714, X, -10, 10, 20362, 22, 20364, 0}),
                            ({10717, Y, -10, -30, 20363, 18, 20365, -20}), ({10716, Y, -5, 5, 20363, 12, 20365, 0})}
@@ -337,7 +337,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job22_LaserCentre()
+    Public Sub LaserCentre()
         Dim rig = TestHost.Started()
         rig.Fields(20370, 3, 20371, 4)
         rig.Probe(10718)
@@ -345,14 +345,14 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job23_RunWithNoModeSelected()
+    Public Sub RunWithNoModeSelected()
         Dim rig = TestHost.Started()
         Assert.Equal({"No Selection"}, rig.Press(10719))
         Assert.Empty(rig.Log())
     End Sub
 
     <Fact>
-    Public Sub Job24_RemoveG68Rotation()
+    Public Sub RemoveG68Rotation()
         Dim rig = TestHost.Started()
         rig.Press(10720)
         rig.Host.SetLED(True, 254)
@@ -361,7 +361,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job25_ClearProbeResults()
+    Public Sub ClearProbeResults()
         Dim rig = TestHost.Started()
         Dim results As Integer() = {20360, 20361, 20362, 20363, 20364, 20365, 20366, 20367, 20372, 20373}
         For Each f As Integer In results.Concat({20368})
@@ -373,7 +373,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job26_ButtonsThePluginIgnores()
+    Public Sub ButtonsThePluginIgnores()
         Dim rig = TestHost.Started()
         For Each button As Integer In {10357, 10358, 10359, 10360, 10361, 10449, 10673, 10674, 10675, 10724}
             Assert.Empty(rig.Press(button))
