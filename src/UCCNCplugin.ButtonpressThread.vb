@@ -4237,11 +4237,12 @@ Partial Public Class UCCNCplugin
                     If Stopflag Then
                         Controller.AddStatusmessage("Stop Button Pressed - Tool Change Position stopped.")
                         RestoreScale()
+                    Else
+                        If OrigXScale <> 1 Or OrigYScale <> 1 Or OrigZScale <> 1 Then
+                            RestoreScale()
+                        End If
+                        Controller.AddStatusmessage("Machine moved to Tool Change Position.")
                     End If
-                    If OrigXScale <> 1 Or OrigYScale <> 1 Or OrigZScale <> 1 Then
-                        RestoreScale()
-                    End If
-                    If Not Stopflag Then Controller.AddStatusmessage("Machine moved to Tool Change Position.")
                     Stopflag = False
                 Case 10676     '/////////////////////////////////////////////////// Goto Zero Start
 
